@@ -1,0 +1,285 @@
+Public Class FBfly
+    Private numNodes As Integer
+    Public flowControl_string As String
+    Public numFlits_leftNetwork As Integer
+    Public total_cycles As Integer
+    Public total_hops As Integer
+    Public topologyform As TopologyForm
+    Private debug As debug
+
+    Public Sub New(ByVal numNode As Integer, ByVal form As TopologyForm, ByVal nodeCords() As Point, ByVal buffersize As Integer, ByVal bufferType As Integer, ByVal FlowCntrlType As Integer, ByVal linkLatency As Integer, ByVal nodeLatency As Integer, ByVal routerPipelineType As Integer, ByVal routerPipelineStages As Integer, ByVal creditbasedON As Boolean, ByVal flitsize As Integer)
+
+        'set debug
+        debug = New debug(numNode)
+        ' debug must be assigned first, since debugMsg reads its flags.
+        debugMsg(0, 0, 0, 0)
+
+        'set the topologyform
+        topologyform = form
+
+        'set the number of nodes
+        Me.numNodes = numNode
+
+        ' With 16 nodes (n = 4) this is 4 * 6 * 2 = 48. That equals the links Steps 1 and 2 create
+        ' for that size, and this value bounds the link scan in Step 3.
+        Dim numlinks As Integer = Math.Sqrt(numNodes) * (3 * (Math.Sqrt(numNodes) - 2)) * 2
+
+        'the first link starts at one
+        Dim localLidIndex As Integer = 1
+
+        ' Math.Sqrt returns a Double. Assigning it to an Integer rounds it, so the layout assumes
+        ' numNodes is a perfect square.
+        Dim column_size As Integer = Math.Sqrt(numNodes)
+
+        Dim squah As Integer = column_size
+
+        Dim node1 As Integer
+        Dim node2 As Integer
+        Dim LegA As Integer
+        Dim LegB As Integer
+
+        Dim n As Integer = Math.Sqrt(numNodes)
+
+        'Setup the drawing
+        Dim nodeSize As Integer = My.Settings.NodeSize
+        Dim linkSize As Integer = My.Settings.LinkSize
+
+        ' Centres the n-by-n grid: half the width of n nodes and n - 1 links is taken from the
+        ' middle of the form. Example: width 800, node 40, link 20, n 4 gives 400 - (80 + 30) =
+        ' 290.
+        Dim baseXCoord As Integer = form.ClientSize.Width / 2 - ((nodeSize * (n / 2)) + (linkSize * ((n - 1) / 2)))
+        Dim baseYCoord As Integer = form.ClientSize.Height / 2 - ((nodeSize * (n / 2) + (linkSize * ((n - 1) / 2))))
+        debugMsg(1, baseXCoord, baseYCoord, 0)
+
+        'Step 0: Create the nodes
+        For i = 0 To numNodes - 1
+            'create the nodes
+            form.topology.TopNodes(i) = New Node(i, buffersize, bufferType, numNodes, FlowCntrlType, 1, routerPipelineType, routerPipelineStages, linkLatency, creditbasedON, flitsize)
+            debugMsg(2, i, 0, 0)
+
+            With form.topology.TopNodes(i).router
+                .Location = nodeCords(i)
+                .Height = nodeSize
+                .Width = nodeSize
+                .Tag = i
+            End With
+
+            form.DrawingArea.Controls.Add(form.topology.TopNodes(i).router)
+
+            AddHandler form.topology.TopNodes(i).router.NodePic.Click, AddressOf form.NodeClick_Event
+            AddHandler form.topology.TopNodes(i).router.NodePic.MouseHover, AddressOf form.NodeHighlight_Event
+            AddHandler form.topology.TopNodes(i).router.NodePic.MouseLeave, AddressOf form.NodeStopHighlight_Event
+        Next
+        debugMsg(3, 0, 0, 0)
+
+
+        'Step 1.
+        'Create the links across each row in the structure
+        For i = 0 To column_size - 1
+            ' Joins each node to every node to its right in the same row. For n = 4, row 0 gets
+            ' 0-1, 0-2, 0-3, 1-2, 1-3, 2-3, which is 6 links per row.
+            For x = 0 To squah - 2
+                For z = 0 To n - x - 2
+                    'find Node1
+                    node1 = x + i * squah
+
+                    'find Node2
+                    node2 = x + 1 + (i * squah) + z
+
+                    'Add the bidirectional link, implemented as two loops
+                    form.topology.TopNodes(node1).router.addLink(localLidIndex, "Right" & z, node2)
+                    ' Both routers use the same link ID, and z numbers the port so that several
+                    ' Right or Left links from one node keep distinct names.
+                    form.topology.TopNodes(node2).router.addLink(localLidIndex, "Left" & z, node1)
+
+                    'Add a link BasicLink with the information to save
+                    'Add it as a single bidirectional, since double links are confusing when we label the graphic
+                    form.topology.TopLinks(localLidIndex) = New BasicLink(localLidIndex, node1, node2, linkLatency)
+
+                    'Now that c is created, position it appropriately
+                    Dim p_Dim As Point
+                    p_Dim.X = baseXCoord + (nodeSize) + ((x \ n) * (nodeSize + linkSize))
+                    p_Dim.Y = baseYCoord + (nodeSize \ 2) + (((localLidIndex - 1) Mod n) * (nodeSize + linkSize))
+
+                    With form.topology.TopLinks(localLidIndex)
+                        .Location = p_Dim
+                        .Height = 2
+                        .Width = linkSize
+                        .Tag = localLidIndex
+                    End With
+
+                    'Add it to the drawing area
+                    form.DrawingArea.Controls.Add(form.topology.TopLinks(localLidIndex))
+
+                    'Add click event handler
+                    AddHandler form.topology.TopLinks(localLidIndex).Click, AddressOf form.LinkClick_Event
+                    AddHandler form.topology.TopLinks(localLidIndex).MouseHover, AddressOf form.LinkHighlight_Event
+                    AddHandler form.topology.TopLinks(localLidIndex).MouseLeave, AddressOf form.LinkStopHighlight_Event
+
+                    debugMsg(4, localLidIndex, node1, node2)
+
+                    'Update tracking variables
+                    localLidIndex = localLidIndex + 1
+                Next
+            Next
+        Next
+        debugMsg(5, 0, 0, 0)
+
+        'Step 2
+        'Add the links across each column
+        Dim y As Integer = 0
+        ' Same pattern down each column. LegA is row i and LegB is the row x + 1 below it. Link
+        ' IDs continue after the last horizontal one.
+        For z = 0 To squah - 1
+            For i = 0 To column_size - 2
+                For x = 0 To n - i - 2
+                    'find Node1
+                    LegA = z + i * squah
+
+                    'find Node2
+                    LegB = z + (i + 1) * squah + x * column_size
+
+                    'Add the bidirectional link, implemented as two individual links
+                    form.topology.TopNodes(LegB).router.addLink(localLidIndex, "Top" & x, LegA)
+                    ' The lower node gets the Top port. The BasicLink below stores the lower node
+                    ' as A, the reverse of the row links.
+                    form.topology.TopNodes(LegA).router.addLink(localLidIndex, "Bottom" & x, LegB)
+
+                    'Add a link BasicLink with the information to save
+                    form.topology.TopLinks(localLidIndex) = New BasicLink(localLidIndex, LegB, LegA, linkLatency)
+
+                    'Now that c is created, position it appropriately
+                    Dim p_Dim As Point
+                    p_Dim.X = baseXCoord + (nodeSize \ 2) + ((y \ (n - 1)) * (nodeSize + linkSize))
+                    p_Dim.Y = baseYCoord + (nodeSize) + (((y) Mod (n - 1)) * (nodeSize + linkSize))
+
+                    With form.topology.TopLinks(localLidIndex)
+                        .Location = p_Dim
+                        .Height = linkSize
+                        .Width = 2
+                        .Tag = localLidIndex
+                    End With
+
+                    'Add it to the drawing area
+                    form.DrawingArea.Controls.Add(form.topology.TopLinks(localLidIndex))
+
+                    'Add click event handler
+                    AddHandler form.topology.TopLinks(localLidIndex).Click, AddressOf form.LinkClick_Event
+                    AddHandler form.topology.TopLinks(localLidIndex).MouseHover, AddressOf form.LinkHighlight_Event
+                    AddHandler form.topology.TopLinks(localLidIndex).MouseLeave, AddressOf form.LinkStopHighlight_Event
+
+                    debugMsg(6, localLidIndex, LegA, LegB)
+
+                    'Update tracking variables
+                    localLidIndex = localLidIndex + 1
+                    y = y + 1
+                Next
+
+            Next
+        Next
+        debugMsg(7, 0, 0, 0)
+
+        'Step 3
+        'Add the routing table for each router
+        For nodeIndex = 0 To numNodes - 1
+            'Create the router table
+            'Topology, Mesh = 3
+            form.topology.TopNodes(nodeIndex).router.initRouterTable(3)
+            debugMsg(9, nodeIndex, 0, 0)
+
+            'Create the Buffers
+            form.topology.TopNodes(nodeIndex).router.initBuffers()
+            debugMsg(10, nodeIndex, 0, 0)
+            'Searches the top links for links that connect to this node, then sets the link 
+            'to output into a buffer and gives the link information about which buffer to output to
+            'when it arrives at the node
+            For link = 1 To numlinks
+                ' A link never joins a node to itself, so each pass sets only this node's end.
+                ' Both A_buffer and B_buffer are set once both end nodes have been processed.
+                If form.topology.TopLinks(link).A = nodeIndex Then
+                    form.topology.TopLinks(link).A_buffer = form.topology.TopNodes(nodeIndex).router.setbufferConnect(link)
+                ElseIf form.topology.TopLinks(link).B = nodeIndex Then
+                    form.topology.TopLinks(link).B_buffer = form.topology.TopNodes(nodeIndex).router.setbufferConnect(link)
+                End If
+            Next
+            debugMsg(11, nodeIndex, 0, 0)
+
+
+            'Create the credit registers
+            form.topology.TopNodes(nodeIndex).router.initCreditRegisters()
+            debugMsg(12, nodeIndex, 0, 0)
+
+        Next
+        debugMsg(8, 0, 0, 0)
+
+    End Sub
+
+    ''' <summary>
+    ''' Link IDs start at 1, so newLinkCoords(x) is applied to TopLinks(x + 1).
+    ''' </summary>
+    Public Sub updatePosition(ByVal newNodeSize As Integer, ByVal newLinkSize As Integer, ByVal newNodeCoords() As Point, ByVal newLinkCoords() As Point)
+        'compute k... should add worst case scenario.
+        Dim k As Double = Math.Sqrt(numNodes) * (Math.Sqrt(numNodes) - 1) * 2
+
+        'update node sizes
+        For i = 0 To numNodes - 1
+            With topologyform.topology.TopNodes(i).router
+                .Location = newNodeCoords(i)
+                .Height = newNodeSize
+                .Width = newNodeSize
+            End With
+        Next
+
+        'Determine when to swap along X and along Y.  XLINK = xcoord; YLINK = ycoord; NLINK = newLinkCoords(x)
+        For x = 0 To k - 1
+            Dim tempLink As BasicLink = topologyform.topology.TopLinks(x + 1)
+            tempLink.Location = newLinkCoords(x)
+
+            'note to self - the below line is no longer necessary, but is here in case FBfly buggs reappear.
+            If x < k / 2 Then tempLink.Width = newLinkSize Else tempLink.Height = newLinkSize
+
+        Next
+    End Sub
+
+    Public Overrides Function ToString() As String
+
+        Dim str As String = "The connections within the Mesh topology are as follows: " & vbNewLine
+
+        For i = 0 To numNodes - 1
+            str = str & topologyform.topology.TopNodes(i).router.ToString
+        Next
+
+        Return str
+
+    End Function
+
+    ''' <summary>
+    ''' Indices 0 to 8 report whole-topology steps when init_fbfly is set. Indices 9 to 12 are per
+    ''' node and show only if init_node is also set for the node in int1.
+    ''' </summary>
+    Private Sub debugMsg(ByVal msgIndex As Integer, ByVal int1 As Integer, ByVal int2 As Integer, ByVal int3 As Integer)
+
+        Dim debugMessages(12) As String
+        debugMessages(0) = "Initialize FBfly: 1 : Topology form and debug setting loaded. (source: FBfly.vb)"
+        debugMessages(1) = "Initialize FBfly: 2 : Base cordinates calculated as " & int1 & " and " & int2 & ". (source: FBfly.vb)"
+        debugMessages(2) = "Initialize FBfly: 3 : Node" & int1 & " has been created. (source: FBfly.vb)"
+        debugMessages(3) = "Initialize FBfly: 4 : Nodes were all created within topology.vb. (source: FBfly.vb)"
+        debugMessages(4) = "Initialize FBfly: 5 : Horizontal link " & int1 & " was created, connecting node " & int2 & " to node " & int3 & ". (source: FBfly.vb)"
+        debugMessages(5) = "Initialize FBfly: 6 : All horizontal links were created. (source: FBfly.vb)"
+        debugMessages(6) = "Initialize FBfly: 7 : Vertical link " & int1 & " was created, connecting node " & int2 & " to node " & int3 & ". (source: FBfly.vb)"
+        debugMessages(7) = "Initialize FBfly: 8 : All vertical links were created. (source: FBfly.vb)"
+        debugMessages(8) = "Initialize FBfly: 9 : The routing tables, credit registers and buffers were instantiated for each node. (source: FBfly.vb)"
+
+        debugMessages(9) = "Initialize FBfly node: " & int1 & "-1 : The routing table for node" & int1 & " has been created. (source: FBfly.vb)"
+        debugMessages(10) = "Initialize FBfly node: " & int1 & "-2 : The buffers for node" & int1 & " has been created. (source: FBfly.vb)"
+        debugMessages(11) = "Initialize FBfly node: " & int1 & "-3 : The links going to node" & int1 & " have been connected to the appropriate buffers. (source: FBfly.vb)"
+        debugMessages(12) = "Initialize FBfly node: " & int1 & "-4 : The credit registers for node" & int1 & " has been created. (source: FBfly.vb)"
+        If debug.init_fbfly And msgIndex < 9 Then
+            MsgBox(debugMessages(msgIndex))
+        ElseIf debug.init_fbfly And msgIndex > 8 Then
+            If debug.init_node(int1) = True Then
+                MsgBox(debugMessages(msgIndex))
+            End If
+        End If
+    End Sub
+End Class

@@ -13,6 +13,13 @@ Public Class Flit
     Public Router_outlink As Integer
     Public initial_cycle As Integer
     Public hops As Integer
+    Public eSet As Integer
+
+    ''' <summary>
+    ''' An empty flit, as queueBuffers fills its slots with.
+    ''' </summary>
+    Public Sub New()
+    End Sub
 
     Public Sub New(ByVal typeIN As Integer, ByVal packetID_in As Integer, ByVal flitSeqNum As Integer, ByVal sourceNode As Integer, ByVal destNode As Integer, ByVal colorIN As SolidBrush, ByVal initialcycle As Integer)
         Type = typeIN

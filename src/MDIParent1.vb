@@ -706,7 +706,7 @@ Public Class MDIParent1
             ' TopForm must already hold a built topology or bus. Its members are read with no null
             ' check.
             If (My.Settings.TopologySel > 0) Then           'an active topology was selected
-                numflitsDrop += (TopForm.topology.TopNodes.Item(i).router.findNumDroppedFlits())
+                numflitsDrop += (TopForm.topology.TopNodes(i).router.findNumDroppedFlits())
             ElseIf (My.Settings.TopologySel = 0) Then       'a bus topology was selected
                 numflitsDrop += (TopForm.bus1.busNode(i).findNumDroppedFlits())
             End If
@@ -802,13 +802,13 @@ Public Class MDIParent1
 
             If (debug.buffer_status_empty = True) Then
                 For source_index As Integer = 0 To (My.Settings.NumNodes - 1)
-                    TopForm.topology.TopNodes.Item(source_index).router.buffer(0).isEmpty()
+                    TopForm.topology.TopNodes(source_index).router.buffer(0).isEmpty()
                 Next
             End If
 
             If (debug.buffer_status_full = True) Then
                 For source_index As Integer = 0 To (My.Settings.NumNodes - 1)
-                    TopForm.topology.TopNodes.Item(source_index).router.buffer(0).isFull()
+                    TopForm.topology.TopNodes(source_index).router.buffer(0).isFull()
                 Next
             End If
 

@@ -1,0 +1,65 @@
+''' <summary>
+''' Each topology built as Run Next Cycle builds it, carrying one flit from node 0 to node 15.
+''' </summary>
+Public Class NetworkTests
+
+    <Fact>
+    Sub MeshRoutesXThenY()
+        Dim main = StartNetwork(1, 16)
+        Dim flit = NewFlit(0, 15)
+        Topo(main).topology.input_NewFlit(flit)
+        Assert.Equal({1, 2, 3, 7, 11, 15}, RunUntilDelivered(main, flit))
+        Assert.Equal(6, flit.hops)
+        main.Close()
+    End Sub
+
+    <Fact>
+    Sub TorusTakesTheWrapLinks()
+        Dim main = StartNetwork(2, 16)
+        Dim flit = NewFlit(0, 15)
+        Topo(main).topology.input_NewFlit(flit)
+        Assert.Equal({3, 15}, RunUntilDelivered(main, flit))
+        Assert.Equal(2, flit.hops)
+        main.Close()
+    End Sub
+
+    <Fact>
+    Sub FlattenedButterflyTakesTheDirectLinks()
+        Dim main = StartNetwork(3, 16)
+        Dim flit = NewFlit(0, 15)
+        Topo(main).topology.input_NewFlit(flit)
+        Assert.Equal({3, 15}, RunUntilDelivered(main, flit))
+        Assert.Equal(2, flit.hops)
+        main.Close()
+    End Sub
+
+    <Fact>
+    Sub BusDeliversAFlit()
+        Dim main = StartNetwork(0, 16)
+        Dim bus = Topo(main).bus1
+        bus.input_NewPacket(NewFlit(0, 5))
+        Dim delivered As Integer = 0
+        For cycle As Integer = 1 To 30
+            main.ToolStripRun.PerformClick()
+            delivered += bus.numPackets_leftNetwork
+        Next
+        Assert.Equal(1, delivered)
+        main.Close()
+    End Sub
+
+    <Fact>
+    Sub MeshHas24LinksAndListsThemInNetworkInformation()
+        Dim main = StartNetwork(1, 16)
+        Dim links = Topo(main).topology.TopLinks.Where(Function(l) l IsNot Nothing).ToArray()
+        Assert.Equal(24, links.Length)
+        ' Every link joins two neighbours: one apart in a row or four apart in a column.
+        Assert.All(links, Sub(l) Assert.Contains(Math.Abs(l.A - l.B), {1, 4}))
+
+        main.NetworkInformationToolStripMenuItem.PerformClick()
+        Dim text = CType(Child(main, "Network Information"), NetworkInformation).RichTextBox1.Text
+        Assert.StartsWith("The connections within the Mesh topology are as follows:", text)
+        Assert.Contains("Node0 has no flits." & vbCrLf & "The link connections are: Top = 0; Right = 1; Bottom = 13; Left = 0", text)
+        Assert.Contains("Node5 has no flits." & vbCrLf & "The link connections are: Top = 16; Right = 5; Bottom = 17; Left = 4", text)
+        main.Close()
+    End Sub
+End Class

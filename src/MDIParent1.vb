@@ -141,7 +141,8 @@ Public Class MDIParent1
         Dim nodeInfoArray(0 To 4) As Integer
         ' tempNode.NodeID is used to index RoutingPosition when the window opens, so it must be
         ' below NumNodes.
-        Dim tempNode As New Router(99, 0, 0, 0, 0, 1, 0, 0, 0, False)
+        Dim tempNode As New Router(0, 0, 0, 0, 0, 1, 0, 0, 0, False)
+        tempNode.initBuffers()      'the router information window draws the router's buffers
         For i = 0 To 4
             nodeInfoArray(i) = "0"     'populate array with an invalid flit (flitID = 0)
         Next
@@ -871,6 +872,26 @@ Public Class MDIParent1
     Private Sub ResetButton_Click(sender As Object, e As EventArgs) Handles ResetButton.Click
         'Reset the simulation and close all children windows
         ResetAllChildren()
+    End Sub
+
+    ''' <summary>
+    ''' Puts the simulation at cycle 0. On the first load there are no windows to rebuild yet.
+    ''' </summary>
+    Private Sub Reset()
+        If firstLoad Then
+            currentcycle = 0
+            CurrentCycleLabel.Text = "Current Cycle = " & currentcycle
+            firstLoad = False
+        Else
+            ResetAllChildren()
+        End If
+    End Sub
+
+    Private Sub ToolStripMultiRun_Click(sender As Object, e As EventArgs) Handles ToolStripMultiRun.Click
+        'run CCperStep clock cycles, each as Run Next Cycle does
+        For i As Integer = 1 To My.Settings.CCperStep
+            ToolStripRun_Click(sender, e)
+        Next
     End Sub
 
     ''' <summary>

@@ -63,12 +63,6 @@ Public Class Properties
             Exit Sub
         End If
 
-        'warn people about using the bus topology
-        If (TopologySelect.SelectedIndex = 0) Then
-            ' This is only a warning, and the settings are still saved after it.
-            MsgBox("WARNING: The current version of ENoCs is having issues with the bus topology. The program may crash while using this setting.")
-        End If
-
         'tell user that we are only supporting 0 and 3 for the buffer options
         'don't actually take their answer to this since we are only supporting the shared buffer
         'and the buffers = inputs buffer options
@@ -197,7 +191,7 @@ Public Class Properties
         End If
     End Sub
 
-    Private Sub PhitSize_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PhitSize_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PhitSize.Leave
         'This code check to see if the user changes the phit size by itself
         'If this occurs, a dialog box appears that ask if the user would like to change
         'the flit size to equal the newly modified phit size
@@ -209,7 +203,7 @@ Public Class Properties
 
     End Sub
 
-    Private Sub FlitSize_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub FlitSize_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FlitSize.Leave
         'This code check to see if the user changes the phit size by itself
         'If this occurs, a dialog box appears that ask if the user would like to change
         'the flit size to equal the newly modified phit size

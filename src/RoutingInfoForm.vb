@@ -26,7 +26,7 @@ Public Class RoutingInfoForm
         Dim urlfile As String
 
         Dim child = New HelpWindow
-        urlfile = "C:\Users\SampleUser\Documents\5Graduate_School\Thesis\OCN Sim\Reading_Material\Route_Computation.txt"
+        urlfile = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Reading_Material", "Route_Computation.txt")
 
         myText = File.ReadAllText(urlfile)
 

@@ -203,8 +203,8 @@ Public Class SimpleBus
     ''' from 0 to numPipelineStages.
     ''' </summary>
     Private Sub advanceNode_pipelines(ByVal currentcycle As Integer)
-        Dim badpacket As Boolean = False
         For j = 0 To numNodes - 1
+            Dim badpacket As Boolean = False   'set when this node's first stage moved on
             Dim travelTime As Integer
             For i = (busNode(j).numPipelineStages - 1) To 0 Step -1
                 'Check if last stage has a packet that has reached the destination

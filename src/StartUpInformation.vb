@@ -19,7 +19,6 @@ Public Class StartUpInformation
         message = message & "3. The help information is currently missing" & vbNewLine
         message = message & "4. Virtual Channels have not yet been implemented" & vbNewLine
         message = message & "5. The Ring topology has not yet been implemented" & vbNewLine
-        message = message & "6. The Bus Topology crashes after several cycles of sim time" & vbNewLine
         message = message & vbNewLine & "User Tip: During simulation, clicking on a node will open up the router " & vbNewLine
         message = message & "information within that node. Clicking on the flits within the router information " & vbNewLine
         message = message & "window will open up the packet information window for that flit."

@@ -20,9 +20,10 @@ Public Class FBfly
         'set the number of nodes
         Me.numNodes = numNode
 
-        ' With 16 nodes (n = 4) this is 4 * 6 * 2 = 48. That equals the links Steps 1 and 2 create
-        ' for that size, and this value bounds the link scan in Step 3.
-        Dim numlinks As Integer = Math.Sqrt(numNodes) * (3 * (Math.Sqrt(numNodes) - 2)) * 2
+        ' Each of the n rows and n columns has n(n - 1)/2 links. With 16 nodes (n = 4) this is
+        ' 4 * 6 * 2 = 48, and with 4 nodes 2 * 1 * 2 = 4. That equals the links Steps 1 and 2
+        ' create, and this value bounds the link scan in Step 3.
+        Dim numlinks As Integer = Math.Sqrt(numNodes) * (Math.Sqrt(numNodes) * (Math.Sqrt(numNodes) - 1) / 2) * 2
 
         'the first link starts at one
         Dim localLidIndex As Integer = 1

@@ -145,7 +145,9 @@ Public Class Router
             For i = 0 To numcreditRegisters - 1
                 If credit_Registers(i).linkID = FlitSending.Router_outlink Then
                     If credit_Registers(i).credit_count > 0 Then
-                        credit_Registers(i).flit_sent() 'update credit count
+                        ' The credit is taken only in the call that hands the flit out; a call
+                        ' that holds it for the link latency takes none.
+                        If Not latencySET Then credit_Registers(i).flit_sent() 'update credit count
                         resourceAvailable = True
                     Else
                         resourceAvailable = False

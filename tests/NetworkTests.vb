@@ -34,6 +34,15 @@ Public Class NetworkTests
     End Sub
 
     <Fact>
+    Sub FourNodeFlattenedButterflyJoinsEveryLinkToALinkBuffer()
+        Dim main = StartNetwork(3, 4)
+        Dim links = Topo(main).topology.TopLinks.Where(Function(l) l IsNot Nothing).ToArray()
+        Assert.Equal(4, links.Length)
+        Assert.All(links, Sub(l) Assert.True(l.A_buffer > 0 AndAlso l.B_buffer > 0))
+        main.Close()
+    End Sub
+
+    <Fact>
     Sub BusDeliversAFlit()
         Dim main = StartNetwork(0, 16)
         Dim bus = Topo(main).bus1

@@ -89,6 +89,13 @@ Public Class MDIParent1
         TopologyMenuStripItem.Checked = False
         RoutingToolStripMenuItem.Checked = False
         StatisticsToolStripMenuItem.Checked = False
+
+        'Clear the markers so the windows open again, as when each is closed from the View Menu
+        TopologyPosition = 0
+        StatisticsPosition = 0
+        FlowControlPosition = 0
+        NetworkInfoPosition = 0
+        ReDim RoutingPosition(0 To My.Settings.NumNodes - 1)
     End Sub
 
     ''' <summary>
@@ -487,6 +494,9 @@ Public Class MDIParent1
 
         'pass dimension of network topology here
         If (My.Settings.TopologySel = 1) Then
+            If (TopologyPosition = 0) Then
+                TopologyWindowOpen()        'the mesh is built by its topology window
+            End If
             NetworkInfoWindow.RichTextBox1.Text = TopForm.mesh1.ToString
         End If
 

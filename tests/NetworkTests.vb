@@ -57,14 +57,14 @@ Public Class NetworkTests
     End Sub
 
     <Fact>
-    Sub MeshHas24LinksAndListsThemInNetworkInformation()
-        Dim main = StartNetwork(1, 16)
+    Sub NetworkInformationListsTheMeshAnd24Links()
+        Dim main = StartNetwork(1, 16, firstCycle:=False)
+        main.NetworkInformationToolStripMenuItem.PerformClick()
         Dim links = Topo(main).topology.TopLinks.Where(Function(l) l IsNot Nothing).ToArray()
         Assert.Equal(24, links.Length)
         ' Every link joins two neighbours: one apart in a row or four apart in a column.
         Assert.All(links, Sub(l) Assert.Contains(Math.Abs(l.A - l.B), {1, 4}))
 
-        main.NetworkInformationToolStripMenuItem.PerformClick()
         Dim text = CType(Child(main, "Network Information"), NetworkInformation).RichTextBox1.Text
         Assert.StartsWith("The connections within the Mesh topology are as follows:", text)
         Assert.Contains("Node0 has no flits." & vbCrLf & "The link connections are: Top = 0; Right = 1; Bottom = 13; Left = 0", text)

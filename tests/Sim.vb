@@ -8,11 +8,11 @@ Imports System.Text.RegularExpressions
 Friend Module Sim
 
     ''' <summary>
-    ''' Opens the main window with the given network and clicks Run Next Cycle once, which builds
-    ''' the topology, flow-control and statistics windows. The injection rate is 0, so only the
-    ''' flits a test injects travel.
+    ''' Opens the main window with the given network and, unless firstCycle is False, clicks Run
+    ''' Next Cycle once, which builds the topology, flow-control and statistics windows. The
+    ''' injection rate is 0, so only the flits a test injects travel.
     ''' </summary>
-    Function StartNetwork(topologySel As Integer, numNodes As Integer, Optional injectionType As Integer = 0) As MDIParent1
+    Function StartNetwork(topologySel As Integer, numNodes As Integer, Optional injectionType As Integer = 0, Optional firstCycle As Boolean = True) As MDIParent1
         With My.Settings
             .StartUpWindowEnable = False
             .TopologySel = topologySel
@@ -33,7 +33,7 @@ Friend Module Sim
         End With
         Dim main As New MDIParent1()
         main.Show()
-        main.ToolStripRun.PerformClick()
+        If firstCycle Then main.ToolStripRun.PerformClick()
         Return main
     End Function
 

@@ -24,6 +24,16 @@ Public Class ToolbarTests
     End Sub
 
     <Fact>
+    Sub RunNextCycleReopensTheWindowsAfterCloseAll()
+        Dim main = StartNetwork(1, 16)
+        main.CloseAllToolStripMenuItem.PerformClick()
+        Assert.Empty(main.MdiChildren)
+        main.ToolStripRun.PerformClick()
+        Assert.Equal({"Network Flow Control", "Network Topology", "Statistics"}, main.MdiChildren.Select(Function(f) f.Text).OrderBy(Function(t) t))
+        main.Close()
+    End Sub
+
+    <Fact>
     Sub ViewRoutingOpensARouterWindowThatDrawsAndClosesIt()
         Dim main = StartNetwork(1, 16)
         main.RoutingToolStripMenuItem.PerformClick()

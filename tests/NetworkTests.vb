@@ -1,5 +1,5 @@
 ''' <summary>
-''' Each topology built as Run Next Cycle builds it, carrying one flit from node 0 to node 15.
+''' Each topology built as Run Next Cycle builds it, carrying flits to their destinations.
 ''' </summary>
 Public Class NetworkTests
 
@@ -56,6 +56,25 @@ Public Class NetworkTests
         main.Close()
     End Sub
 
+    <Fact>
+    Sub BusSendsTheFlitsOfOneNodeInOrder()
+        Dim main = StartNetwork(0, 16)
+        Dim bus = Topo(main).bus1
+        Dim node = bus.busNode(5)
+        For id As Integer = 1 To 3
+            bus.input_NewPacket(NewFlit(5, 9, id))
+        Next
+        ' The flit waiting for the bus is always the oldest one in the node's buffer, which is
+        ' the one the bus takes out of the buffer when it is granted.
+        Dim delivered As Integer = 0
+        For cycle As Integer = 1 To 12
+            main.ToolStripRun.PerformClick()
+            delivered += bus.numPackets_leftNetwork
+            If node.pipelinestage(1) IsNot Nothing Then Assert.Same(node.buffer(0).b(0), node.pipelinestage(1))
+        Next
+        Assert.Equal(3, delivered)
+        main.Close()
+    End Sub
     <Fact>
     Sub NetworkInformationListsTheMeshAnd24Links()
         Dim main = StartNetwork(1, 16, firstCycle:=False)

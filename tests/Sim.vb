@@ -45,6 +45,13 @@ Friend Module Sim
         Return Child(main, "Network Topology")
     End Function
 
+    ''' <summary>
+    ''' Raises one of a control's events, e.g. "OnPaint", as the window system would.
+    ''' </summary>
+    Sub Raise(control As Control, onEvent As String, args As EventArgs)
+        GetType(Control).GetMethod(onEvent, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(control, {args})
+    End Sub
+
     Function NewFlit(source As Integer, destination As Integer, Optional id As Integer = 1) As Flit
         Return New Flit(3, id, 0, source, destination, New SolidBrush(Color.Red), 0)
     End Function

@@ -1,7 +1,5 @@
-Imports System.Reflection
-
 ''' <summary>
-''' The toolbar and menu parts that issue the simulation's start, multi-cycle runs and windows.
+''' The main window's start, its toolbar and the menu items that open and close windows.
 ''' </summary>
 Public Class ToolbarTests
 
@@ -37,8 +35,8 @@ Public Class ToolbarTests
     Sub ViewRoutingOpensARouterWindowThatDrawsAndClosesIt()
         Dim main = StartNetwork(1, 16)
         main.RoutingToolStripMenuItem.PerformClick()
-        Dim window = Child(main, "Router Information")
-        window.DrawToBitmap(New Bitmap(window.Width, window.Height), New Rectangle(0, 0, window.Width, window.Height))
+        Dim drawing = CType(Child(main, "Router Information"), RoutingInfoForm).PictureBox1
+        Raise(drawing, "OnPaint", New PaintEventArgs(Graphics.FromImage(New Bitmap(drawing.Width, drawing.Height)), drawing.ClientRectangle))
         main.RoutingToolStripMenuItem.PerformClick()
         Assert.DoesNotContain(main.MdiChildren, Function(f) f.Text = "Router Information" AndAlso f.Visible)
         main.Close()
@@ -49,32 +47,11 @@ Public Class ToolbarTests
         Dim main = StartNetwork(1, 16)
         main.RoutingWindowOpen(Topo(main).topology.TopNodes(5).router)
         Dim window As RoutingInfoForm = Child(main, "Router Information")
-        GetType(Control).GetMethod("OnMouseDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).
-            Invoke(window.RouteComp_label, {New MouseEventArgs(MouseButtons.Left, 2, 5, 5, 0)})
+        Raise(window.RouteComp_label, "OnMouseDoubleClick", New MouseEventArgs(MouseButtons.Left, 2, 5, 5, 0))
         Dim help = Application.OpenForms.OfType(Of HelpWindow)().Last()
         Assert.Equal("Route Computation", help.TitleText.Text)
         Assert.Contains("routing table", help.ReadingText.Text)
         help.Close()
-        main.Close()
-    End Sub
-
-    <Fact>
-    Sub BusSendsTheFlitsOfOneNodeInOrder()
-        Dim main = StartNetwork(0, 16)
-        Dim bus = Topo(main).bus1
-        Dim node = bus.busNode(5)
-        For id As Integer = 1 To 3
-            bus.input_NewPacket(NewFlit(5, 9, id))
-        Next
-        ' The flit waiting for the bus is always the oldest one in the node's buffer, which is
-        ' the one the bus takes out of the buffer when it is granted.
-        Dim delivered As Integer = 0
-        For cycle As Integer = 1 To 12
-            main.ToolStripRun.PerformClick()
-            delivered += bus.numPackets_leftNetwork
-            If node.pipelinestage(1) IsNot Nothing Then Assert.Same(node.buffer(0).b(0), node.pipelinestage(1))
-        Next
-        Assert.Equal(3, delivered)
         main.Close()
     End Sub
 End Class

@@ -3,33 +3,20 @@
 ''' </summary>
 Public Class NetworkTests
 
-    <Fact>
-    Sub MeshRoutesXThenY()
-        Dim main = StartNetwork(1, 16)
+    ''' <summary>
+    ''' A flit from node 0 to node 15: the mesh goes along row 0, then down column 3 (X-Y); the
+    ''' torus and the flattened butterfly take one link to node 3 and one to node 15.
+    ''' </summary>
+    <Theory>
+    <InlineData(1, New Integer() {1, 2, 3, 7, 11, 15})>
+    <InlineData(2, New Integer() {3, 15})>
+    <InlineData(3, New Integer() {3, 15})>
+    Sub AFlitLeavesAtItsDestinationAfterTheExpectedHops(topologySel As Integer, path As Integer())
+        Dim main = StartNetwork(topologySel, 16)
         Dim flit = NewFlit(0, 15)
         Topo(main).topology.input_NewFlit(flit)
-        Assert.Equal({1, 2, 3, 7, 11, 15}, RunUntilDelivered(main, flit))
-        Assert.Equal(6, flit.hops)
-        main.Close()
-    End Sub
-
-    <Fact>
-    Sub TorusTakesTheWrapLinks()
-        Dim main = StartNetwork(2, 16)
-        Dim flit = NewFlit(0, 15)
-        Topo(main).topology.input_NewFlit(flit)
-        Assert.Equal({3, 15}, RunUntilDelivered(main, flit))
-        Assert.Equal(2, flit.hops)
-        main.Close()
-    End Sub
-
-    <Fact>
-    Sub FlattenedButterflyTakesTheDirectLinks()
-        Dim main = StartNetwork(3, 16)
-        Dim flit = NewFlit(0, 15)
-        Topo(main).topology.input_NewFlit(flit)
-        Assert.Equal({3, 15}, RunUntilDelivered(main, flit))
-        Assert.Equal(2, flit.hops)
+        Assert.Equal(path, RunUntilDelivered(main, flit))
+        Assert.Equal(path.Length, flit.hops)
         main.Close()
     End Sub
 

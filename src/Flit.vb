@@ -1,6 +1,6 @@
 ''' <summary>
-''' One piece of a packet, identified by packetID and seqNum. currentBufferID, Router_outlink and
-''' hops are not set here and start at 0.
+''' One piece of a packet, identified by packetID and seqNum. currentBufferID, Router_outlink,
+''' Router_inlink (the link it last came in on) and hops are not set here and start at 0.
 ''' </summary>
 Public Class Flit
     Public Type As Integer
@@ -11,6 +11,7 @@ Public Class Flit
     Public color As SolidBrush
     Public currentBufferID As Integer
     Public Router_outlink As Integer
+    Public Router_inlink As Integer
     Public initial_cycle As Integer
     Public hops As Integer
     Public eSet As Integer

@@ -123,6 +123,7 @@ Public Class Topology
                 flowControl_string += "Flit" & movingflits_After_PipelineTraversal(i).packetID & " sent from node" & i & " toward next node." & vbCrLf
                 flits_left_this_clockcycle += 1                                                                     'used to check for network resource availability (i.e deadlock)
                 debugMsg(7, nextnodeID, 0, 0)
+                movingflits_After_PipelineTraversal(i).Router_inlink = nextnodeID
                 TopLinks(nextnodeID).SendFlit(i, movingflits_After_PipelineTraversal(i))
             ElseIf nextnodeID = 0 Then
                 debugMsg(8, 0, 0, 0)                                                                                'if next nodeID is 0 (i.e., the destination), it computed and displays destinaton inforamtion

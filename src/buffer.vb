@@ -88,7 +88,9 @@ Public Class buffer
             ' still points at the same flit.
             nextToPipeline = nextToPipeline - 1
             If bufferID > 0 Then Credit = True 'if flit is read from buffer, and not input buffer, set credit to true
-            If bufferID = 0 And My.Settings.bufferDesign = 0 Then Credit = True 'if not in advanced buffer config, and buffer0 is sent from, the credit is set to true
+            ' The one shared buffer returns its credit over the link the flit came in on; a flit
+            ' injected at this node came over none.
+            If bufferID = 0 And My.Settings.bufferDesign = 0 And flitout.Router_inlink > 0 Then Credit = True : linkID = flitout.Router_inlink 'if not in advanced buffer config, and buffer0 is sent from, the credit is set to true
             Return flitout
         Else
             MsgBox("ERROR: Tried to take flit from buffer, but buffer" & bufferID & " is empty in node" & nodeNum & ".")

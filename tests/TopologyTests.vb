@@ -3,9 +3,17 @@
 ''' </summary>
 Public Class TopologyTests
 
-    <Fact>
-    Sub ALinkBufferThatSendsReturnsTheCreditUpstream()
-        Dim main = StartNetwork(1, 4)
+    ''' <summary>
+    ''' Buffer design 3 has a buffer per link; design 0, one buffer shared by all links, returns
+    ''' the credit over the link the flit came in on.
+    ''' </summary>
+    <Theory>
+    <InlineData(3)>
+    <InlineData(0)>
+    Sub ALinkBufferThatSendsReturnsTheCreditUpstream(bufferDesign As Integer)
+        Dim main = StartNetwork(1, 4, firstCycle:=False)
+        My.Settings.bufferDesign = bufferDesign
+        main.ToolStripRun.PerformClick()
         Dim topology = Topo(main).topology
         Dim register = topology.TopNodes(0).router.credit_Registers.Single(Function(r) r.linkID = 1)
         topology.input_NewFlit(NewFlit(0, 1, 1))

@@ -347,6 +347,7 @@ Public Class MDIParent1
         statForm.bwbox = My.Settings.bwbox
         statForm.areabox1 = My.Settings.areabox
         statForm.powerbox = My.Settings.powerbox
+        statForm.droppedbox = My.Settings.droppedFlitbox
 
         statForm.StartPosition = FormStartPosition.Manual
 

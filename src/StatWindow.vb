@@ -70,18 +70,19 @@ Public Class StatWindow
     End Sub
 
     ''' <summary>
-    ''' Only valid after Load has created the labels. It rewrites every label whatever its flag.
+    ''' Only valid after Load has created the labels. Like Load, it writes only the labels whose
+    ''' flag is set.
     ''' </summary>
     Public Sub updateStats()
         bandwidth = calcBandwidth()
 
-        statLabel(0).Text = "Average Network Latency in Clock Cycles: " & cycles
-        statLabel(1).Text = "Average Network Latency in Hops: " & AverageLatency
-        statLabel(2).Text = "Network Bandwidth: " & bandwidth & " bits per cycle"
-        statLabel(3).Text = "Network Throughput: " & throughput & " bits per cycle"
-        statLabel(4).Text = "Area of Network: " & area
-        statLabel(5).Text = "Power Consumption: " & power
-        statLabel(6).Text = "Number of Flits Dropped: " & droppedflits
+        If cyclebox Then statLabel(0).Text = "Average Network Latency in Clock Cycles: " & cycles
+        If latencybox Then statLabel(1).Text = "Average Network Latency in Hops: " & AverageLatency
+        If bwbox Then statLabel(2).Text = "Network Bandwidth: " & bandwidth & " bits per cycle"
+        If throughputbox Then statLabel(3).Text = "Network Throughput: " & throughput & " bits per cycle"
+        If areabox1 Then statLabel(4).Text = "Area of Network: " & area
+        If powerbox Then statLabel(5).Text = "Power Consumption: " & power
+        If droppedbox Then statLabel(6).Text = "Number of Flits Dropped: " & droppedflits
     End Sub
 
     Public Sub New()

@@ -1,6 +1,28 @@
 Public Class StatWindowTests
 
     <Fact>
+    Sub OnlyTheTickedStatisticsShowAsTheCyclesRun()
+        My.Settings.CyclesBox = True
+        My.Settings.HopsBox = False
+        My.Settings.bwbox = True
+        My.Settings.Throughputbox = True
+        My.Settings.areabox = False
+        My.Settings.powerbox = False
+        My.Settings.droppedFlitbox = False
+        Dim main = StartNetwork(1, 16)
+        Topo(main).topology.input_NewFlit(NewFlit(0, 1))
+        For cycle As Integer = 1 To 15
+            main.ToolStripRun.PerformClick()
+        Next
+        Dim labels = Child(main, "Statistics").Controls.OfType(Of Label)().OrderBy(Function(l) l.Top).Select(Function(l) l.Text)
+        Assert.Equal({"Average Network Latency in Clock Cycles: 10", "", "Network Bandwidth: 512 bits per cycle",
+                      "Network Throughput: 2 bits per cycle", "", "", ""}, labels)
+        My.Settings.HopsBox = True
+        My.Settings.droppedFlitbox = True
+        main.Close()
+    End Sub
+
+    <Fact>
     Sub LatencyAveragesOverAllArrivalsSoFar()
         Dim stats As New StatWindow()
         stats.newLatency_cycles(10, 2)

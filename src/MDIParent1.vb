@@ -494,11 +494,15 @@ Public Class MDIParent1
         NetworkInfoWindow.Height = dimension.Y
 
         'pass dimension of network topology here
-        If (My.Settings.TopologySel = 1) Then
+        If (My.Settings.TopologySel = 1 Or My.Settings.TopologySel = 2) Then
             If (TopologyPosition = 0) Then
-                TopologyWindowOpen()        'the mesh is built by its topology window
+                TopologyWindowOpen()        'the mesh or torus is built by its topology window
             End If
-            NetworkInfoWindow.RichTextBox1.Text = TopForm.mesh1.ToString
+            If (My.Settings.TopologySel = 1) Then
+                NetworkInfoWindow.RichTextBox1.Text = TopForm.mesh1.ToString
+            Else
+                NetworkInfoWindow.RichTextBox1.Text = TopForm.torus1.ToString
+            End If
         End If
 
         NetworkInfoWindow.StartPosition = FormStartPosition.Manual

@@ -449,7 +449,7 @@ Public Class Router
         Else
             fileString = "Node" & NodeID & " contains flits"
             For i = 0 To numBuffers - 1
-                buffer(i).ToString()
+                If GetnumFlits(i) > 0 Then fileString = fileString & vbCrLf & "Buffer " & i & ": " & buffer(i).ToString()
             Next
         End If
         fileString = fileString & vbCrLf & "The link connections are: " & _

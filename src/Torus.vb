@@ -90,6 +90,8 @@ Public Class Torus
 
                 ' Both ends register the same link number, with opposite directions.
                 form.topology.TopNodes(linkNumHorz).router.addLink(linkNum, "Left", linkNumVar)
+                form.topology.TopNodes(linkNumVar).router.Connection1 = linkNum      'Right
+                form.topology.TopNodes(linkNumHorz).router.Connection3 = linkNum     'Left
 
                 form.topology.TopLinks(linkNum) = New BasicLink(linkNum, linkNumVar, linkNumHorz, linkLatency)
                 With form.topology.TopLinks(linkNum)
@@ -128,6 +130,8 @@ Public Class Torus
 
                 form.topology.TopNodes(linkNumVert).router.addLink(linkNum, "Top", linkNumVar) 'top and bottom are wrong. Link numbered are always from top down
                 form.topology.TopNodes(linkNumVar).router.addLink(linkNum, "Bottom", linkNumVert)
+                form.topology.TopNodes(linkNumVert).router.Connection0 = linkNum     'Top
+                form.topology.TopNodes(linkNumVar).router.Connection2 = linkNum      'Bottom
                 ' End A is the lower node and end B the upper one.
                 form.topology.TopLinks(linkNum) = New BasicLink(linkNum, linkNumVert, linkNumVar, linkLatency)
                 With form.topology.TopLinks(linkNum)

@@ -77,4 +77,16 @@ Public Class NetworkTests
         Assert.Contains("Node5 has no flits." & vbCrLf & "The link connections are: Top = 16; Right = 5; Bottom = 17; Left = 4", text)
         main.Close()
     End Sub
+
+    <Fact>
+    Sub NetworkInformationListsTheTorusWrapLinksAndTheFlitsInEachBuffer()
+        Dim main = StartNetwork(2, 16)
+        Topo(main).topology.input_NewFlit(NewFlit(0, 15, 7))
+        main.NetworkInformationToolStripMenuItem.PerformClick()
+        Dim text = CType(Child(main, "Network Information"), NetworkInformation).RichTextBox1.Text
+        Assert.StartsWith("The connections within the Torus topology are as follows:", text)
+        Assert.Contains("Node0 contains flits" & vbCrLf & "Buffer 0: 7" & vbCrLf & "The link connections are: Top = 20; Right = 1; Bottom = 17; Left = 4", text)
+        Assert.Contains("Node5 has no flits." & vbCrLf & "The link connections are: Top = 21; Right = 6; Bottom = 22; Left = 5", text)
+        main.Close()
+    End Sub
 End Class

@@ -98,16 +98,8 @@ Public Class FBfly
                     form.topology.TopLinks(localLidIndex) = New BasicLink(localLidIndex, node1, node2, linkLatency)
 
                     'Now that c is created, position it appropriately
-                    Dim p_Dim As Point
-                    p_Dim.X = baseXCoord + (nodeSize) + ((x \ n) * (nodeSize + linkSize))
-                    p_Dim.Y = baseYCoord + (nodeSize \ 2) + (((localLidIndex - 1) Mod n) * (nodeSize + linkSize))
-
-                    With form.topology.TopLinks(localLidIndex)
-                        .Location = p_Dim
-                        .Height = 2
-                        .Width = linkSize
-                        .Tag = localLidIndex
-                    End With
+                    form.topology.TopLinks(localLidIndex).Tag = localLidIndex
+                    placeLink(localLidIndex, nodeCords, nodeSize)
 
                     'Add it to the drawing area
                     form.DrawingArea.Controls.Add(form.topology.TopLinks(localLidIndex))
@@ -150,16 +142,8 @@ Public Class FBfly
                     form.topology.TopLinks(localLidIndex) = New BasicLink(localLidIndex, LegB, LegA, linkLatency)
 
                     'Now that c is created, position it appropriately
-                    Dim p_Dim As Point
-                    p_Dim.X = baseXCoord + (nodeSize \ 2) + ((y \ (n - 1)) * (nodeSize + linkSize))
-                    p_Dim.Y = baseYCoord + (nodeSize) + (((y) Mod (n - 1)) * (nodeSize + linkSize))
-
-                    With form.topology.TopLinks(localLidIndex)
-                        .Location = p_Dim
-                        .Height = linkSize
-                        .Width = 2
-                        .Tag = localLidIndex
-                    End With
+                    form.topology.TopLinks(localLidIndex).Tag = localLidIndex
+                    placeLink(localLidIndex, nodeCords, nodeSize)
 
                     'Add it to the drawing area
                     form.DrawingArea.Controls.Add(form.topology.TopLinks(localLidIndex))
@@ -216,11 +200,37 @@ Public Class FBfly
     End Sub
 
     ''' <summary>
-    ''' Link IDs start at 1, so newLinkCoords(x) is applied to TopLinks(x + 1).
+    ''' Puts the link control over the line DrawingArea_Paint draws: a row link from the right
+    ''' edge of its left node A to its right node B, a column link from the bottom edge of its
+    ''' upper node B to its lower node A. Beyond 4 nodes the line is moved into the node by the
+    ''' link's rank (nodes passed) and by whether the node it leaves sits at an odd place.
+    ''' </summary>
+    Private Sub placeLink(ByVal linkID As Integer, ByVal nodeCords() As Point, ByVal nodeSize As Integer)
+        Dim n As Integer = Math.Sqrt(numNodes)
+        With topologyform.topology.TopLinks(linkID)
+            Dim horizontal As Boolean = (.A \ n = .B \ n)
+            Dim flynode As Integer = If(horizontal, .A Mod n, .B \ n)
+            Dim rank As Integer = If(horizontal, .B - .A, (.A - .B) \ n) - 1
+            Dim offset As Integer = nodeSize \ 2                   'a 4-node network is drawn as a mesh
+            If n > 2 Then
+                Dim offset_mult As Integer = nodeSize \ (3 * (n - 2)) - 1
+                offset = 5 + (offset_mult * (n - 1) + 1) * (flynode Mod 2) + rank * offset_mult
+            End If
+            If horizontal Then
+                .Bounds = New Rectangle(nodeCords(.A).X + nodeSize, nodeCords(.A).Y + offset, nodeCords(.B).X - nodeCords(.A).X - nodeSize, 2)
+            Else
+                .Bounds = New Rectangle(nodeCords(.B).X + offset, nodeCords(.B).Y + nodeSize, 2, nodeCords(.A).Y - nodeCords(.B).Y - nodeSize)
+            End If
+        End With
+    End Sub
+
+    ''' <summary>
+    ''' The links are placed from the new node positions; newLinkCoords is laid out for a
+    ''' network with two links per node and does not fit the flattened butterfly.
     ''' </summary>
     Public Sub updatePosition(ByVal newNodeSize As Integer, ByVal newLinkSize As Integer, ByVal newNodeCoords() As Point, ByVal newLinkCoords() As Point)
-        'compute k... should add worst case scenario.
-        Dim k As Double = Math.Sqrt(numNodes) * (Math.Sqrt(numNodes) - 1) * 2
+        'compute k, the number of links: n(n - 1)/2 in each of the n rows and n columns
+        Dim k As Double = numNodes * (Math.Sqrt(numNodes) - 1)
 
         'update node sizes
         For i = 0 To numNodes - 1
@@ -231,14 +241,8 @@ Public Class FBfly
             End With
         Next
 
-        'Determine when to swap along X and along Y.  XLINK = xcoord; YLINK = ycoord; NLINK = newLinkCoords(x)
         For x = 0 To k - 1
-            Dim tempLink As BasicLink = topologyform.topology.TopLinks(x + 1)
-            tempLink.Location = newLinkCoords(x)
-
-            'note to self - the below line is no longer necessary, but is here in case FBfly buggs reappear.
-            If x < k / 2 Then tempLink.Width = newLinkSize Else tempLink.Height = newLinkSize
-
+            placeLink(x + 1, newNodeCoords, newNodeSize)
         Next
     End Sub
 

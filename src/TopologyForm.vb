@@ -210,16 +210,19 @@ Public Class TopologyForm
         lwpltr = 0 ' count of columns in a row
         For i = 0 To (numlinks - 1)
             If i < numlinks \ 2 Then ' creating links as horizontal links
-                ' Horizontal link i sits in column i \ width and row i Mod width. Example:
+                ' Horizontal link i sits in column i Mod width and row i \ width. Example:
                 ' nodeSize 30, linkSize 20, width 4 and i = 5 give X = base.X + 80 and Y = base.Y
-                ' + 65.
-                linkCoordinates(i).X = CInt(base.X + nodeSize + ((i \ width) * (nodeSize + linkSize)))
-                linkCoordinates(i).Y = CInt(base.Y + (nodeSize \ 2) + ((i Mod width) * (nodeSize + linkSize)))
+                ' + 65. The last of each row wraps around, over the arc drawn above the row.
+                linkCoordinates(i).X = CInt(base.X + nodeSize + ((i Mod width) * (nodeSize + linkSize)))
+                linkCoordinates(i).Y = CInt(base.Y + (nodeSize \ 2) + ((i \ width) * (nodeSize + linkSize)))
+                If i Mod width = width - 1 Then linkCoordinates(i) = New Point(base.X + nodeSize \ 2, base.Y - 5 + (i \ width) * (nodeSize + linkSize))
             Else                 'if greater than 1/2 the way thru the elements, create as vertical links
-                ' lwpltr counts vertical links from 0; the column is lwpltr Mod width and the row
-                ' lwpltr \ width.
-                linkCoordinates(i).X = CInt(base.X + (nodeSize \ 2) + ((lwpltr Mod width) * (nodeSize + linkSize)))
-                linkCoordinates(i).Y = CInt(base.Y + nodeSize + ((lwpltr \ width) * (nodeSize + linkSize)))
+                ' lwpltr counts vertical links from 0 down each column; the column is lwpltr \
+                ' width and the row lwpltr Mod width. The last of each column wraps around, over
+                ' the arc drawn left of the column.
+                linkCoordinates(i).X = CInt(base.X + (nodeSize \ 2) + ((lwpltr \ width) * (nodeSize + linkSize)))
+                linkCoordinates(i).Y = CInt(base.Y + nodeSize + ((lwpltr Mod width) * (nodeSize + linkSize)))
+                If lwpltr Mod width = width - 1 Then linkCoordinates(i) = New Point(base.X - 5 + (lwpltr \ width) * (nodeSize + linkSize), base.Y + nodeSize \ 2)
                 lwpltr += 1
             End If
         Next

@@ -95,11 +95,13 @@ Public Class Torus
 
                 form.topology.TopLinks(linkNum) = New BasicLink(linkNum, linkNumVar, linkNumHorz, linkLatency)
                 With form.topology.TopLinks(linkNum)
-                    ' With NodeSize 40, LinkSize 20, col_size 4 and linkNum 6, this gives (baseX +
-                    ' 100, baseY + 80).
-                    .Location = New Point(baseX + NodeSize + (((linkNum - 1) \ col_size)) * (NodeSize + LinkSize), baseY + (NodeSize \ 2) + (((linkNum - 1) Mod col_size)) * (NodeSize + linkSize))
+                    ' Column y, row x. With NodeSize 40, LinkSize 20, col_size 4 and linkNum 6, this
+                    ' gives (baseX + 100, baseY + 80).
+                    .Location = New Point(baseX + NodeSize + (((linkNum - 1) Mod col_size)) * (NodeSize + LinkSize), baseY + (NodeSize \ 2) + (((linkNum - 1) \ col_size)) * (NodeSize + linkSize))
                     .Height = 2
                     .Width = LinkSize
+                    ' The wrap-around link lies on the top of the arc drawn over its row.
+                    If (y = col_size - 1) Then .Bounds = New Rectangle(baseX + NodeSize \ 2, baseY - 5 + x * (NodeSize + LinkSize), (NodeSize + LinkSize) * (col_size - 1), 2)
                     .Tag = linkNum
                 End With
                 form.DrawingArea.Controls.Add(form.topology.TopLinks(linkNum))
@@ -135,11 +137,13 @@ Public Class Torus
                 ' End A is the lower node and end B the upper one.
                 form.topology.TopLinks(linkNum) = New BasicLink(linkNum, linkNumVert, linkNumVar, linkLatency)
                 With form.topology.TopLinks(linkNum)
-                    ' m_Link counts vertical links from 0, while linkNum continues after the
-                    ' horizontal ones.
-                    .Location = New Point(baseX + (NodeSize \ 2) + (m_Link Mod col_size) * (NodeSize + linkSize), baseY + (NodeSize + (m_Link \ col_size) * (NodeSize + linkSize)))
+                    ' m_Link counts vertical links from 0 down each column, while linkNum continues
+                    ' after the horizontal ones.
+                    .Location = New Point(baseX + (NodeSize \ 2) + (m_Link \ col_size) * (NodeSize + linkSize), baseY + (NodeSize + (m_Link Mod col_size) * (NodeSize + linkSize)))
                     .Height = LinkSize
                     .Width = 2
+                    ' The wrap-around link lies on the left of the arc drawn beside its column.
+                    If (y = row_size - 1) Then .Bounds = New Rectangle(baseX - 5 + x * (NodeSize + LinkSize), baseY + NodeSize \ 2, 2, (NodeSize + LinkSize) * (row_size - 1))
                     .Tag = linkNum
                 End With
                 form.DrawingArea.Controls.Add(form.topology.TopLinks(linkNum))
@@ -187,14 +191,16 @@ Public Class Torus
         Next
 
         ' newLinkCoords is 0-based while TopLinks starts at 1. Only the length is resized; the
-        ' 2-pixel thickness is kept.
+        ' 2-pixel thickness is kept. Every n-th link wraps around and spans its row or column.
+        Dim n As Integer = Math.Sqrt(numNodes)
         For i As Integer = 0 To numLinks - 1
             With topologyform.topology.TopLinks(i + 1)
                 .Location = newLinkCoords(i)
+                Dim length As Integer = If(i Mod n = n - 1, (newNodeSize + newLinkSize) * (n - 1), newLinkSize)
                 If i < numLinks / 2 Then
-                    .Width = newLinkSize
+                    .Width = length
                 Else
-                    .Height = newLinkSize
+                    .Height = length
                 End If
             End With
         Next

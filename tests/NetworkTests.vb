@@ -89,4 +89,42 @@ Public Class NetworkTests
         Assert.Contains("Node5 has no flits." & vbCrLf & "The link connections are: Top = 21; Right = 6; Bottom = 22; Left = 5", text)
         main.Close()
     End Sub
+
+    ''' <summary>
+    ''' Each link's control lies over the line DrawingArea_Paint draws for it, before and after
+    ''' zooming: a straight link fills the gap between its two nodes; a torus wrap-around link
+    ''' runs over the arc above its row or left of its column, from one end node's centre to the
+    ''' other's.
+    ''' </summary>
+    <Theory>
+    <InlineData(2)>
+    <InlineData(3)>
+    Sub EachLinkControlLiesOverItsLinkAtEveryZoom(topologySel As Integer)
+        Dim main = StartNetwork(topologySel, 16)
+        Dim form = Topo(main)
+        For Each zoom In {Nothing, form.ZoomIn, form.ZoomOut, form.ZoomOut}
+            If zoom IsNot Nothing Then zoom.PerformClick()
+            Dim half As Integer = My.Settings.NodeSize \ 2
+            For Each link In form.topology.TopLinks.Where(Function(l) l IsNot Nothing)
+                Dim a = form.topology.TopNodes(link.A).router.Bounds
+                Dim b = form.topology.TopNodes(link.B).router.Bounds
+                Dim c = link.Bounds
+                If a.Top = b.Top And link.A < link.B Then       'a row link, A on the left
+                    Assert.Equal({a.Right, b.Left}, {c.Left, c.Right})
+                    Assert.InRange(c.Top, a.Top, a.Bottom)
+                ElseIf a.Top = b.Top Then                        'a row's wrap-around link, B first in the row
+                    Assert.Equal({b.Left + half, a.Left + half}, {c.Left, c.Right})
+                    Assert.True(c.Bottom < a.Top)
+                ElseIf link.A > link.B Then                      'a column link, A below
+                    Assert.Equal({b.Bottom, a.Top}, {c.Top, c.Bottom})
+                    Assert.InRange(c.Left, a.Left, a.Right)
+                Else                                             'a column's wrap-around link, A first in the column
+                    Assert.Equal({a.Top + half, b.Top + half}, {c.Top, c.Bottom})
+                    Assert.True(c.Right < a.Left)
+                End If
+            Next
+        Next
+        form.ZoomIn.PerformClick()
+        main.Close()
+    End Sub
 End Class

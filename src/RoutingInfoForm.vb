@@ -44,7 +44,7 @@ Public Class RoutingInfoForm
     ''' <summary>
     ''' Creates the clickable controls once. Tiles are placed right to left, so tile 0 of each
     ''' buffer sits at the rightmost slot, matching the order PictureBox1_Paint draws them. Row
-    ''' spacing follows the single-VC layout in PictureBox1_Paint.
+    ''' spacing follows the rows PictureBox1_Paint draws, with one VC or more.
     ''' </summary>
     Private Sub addFlitControls()
         Dim flits_xL As Integer    'top left x and y coordinate of flit control
@@ -61,7 +61,7 @@ Public Class RoutingInfoForm
                 With bufferSlots(flitCntrlCount)
                     .Left = flits_xL
                     .Top = flits_yT
-                    .Height = 10
+                    .Height = VCheight
                     .Width = 10
                 End With
 
@@ -79,7 +79,8 @@ Public Class RoutingInfoForm
                 flits_xL -= 10
             Next
 
-            flits_yT = flits_yT + inputbox_height + space
+            ' With one VC PictureBox1_Paint also moves each row down by VCspace.
+            flits_yT = flits_yT + inputbox_height + space + If(numVCs > 1, 0, VCspace)
         Next
 
         ' Pipeline stages are 1-based in nodeIN.pipelinestage, so stage 1 lands at the same x as

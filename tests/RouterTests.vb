@@ -61,3 +61,40 @@ Public Class RouterTests
         main.Close()
     End Sub
 End Class
+
+''' <summary>
+''' The Router Information window of a router.
+''' </summary>
+Public Class RouterInformationTests
+
+    <Fact>
+    Sub EveryDrawnFlitHasItsClickTargetOverIt()
+        Dim main = StartNetwork(1, 16)
+        Dim router = Topo(main).topology.TopNodes(0).router
+        Dim colours = {Color.Red, Color.Green, Color.Blue}
+        For i As Integer = 0 To router.numBuffers - 1
+            router.buffer(i).inputFlit(New Flit(3, i + 1, 0, 0, 5, New SolidBrush(colours(i)), 0))
+        Next
+        main.RoutingWindowOpen(router)
+        Dim window = CType(Child(main, "Router Information"), RoutingInfoForm)
+        Dim picture = window.PictureBox1
+        Using drawing As New Bitmap(picture.Width, picture.Height), g = Graphics.FromImage(drawing)
+            Raise(picture, "OnPaint", New PaintEventArgs(g, picture.ClientRectangle))
+            Dim targets = window.bufferSlots.Where(Function(t) t IsNot Nothing AndAlso t.flit IsNot Nothing).ToArray()
+            Assert.Equal(3, targets.Length)
+            ' The middle of the drawn tile, found by following its colour up and down from the
+            ' target's centre, lies within the target.
+            For Each target In targets
+                Dim colour = target.flit.color.Color.ToArgb()
+                Dim x = target.Left + target.Width \ 2
+                Dim top = target.Top + target.Height \ 2
+                Dim bottom = top
+                Assert.Equal(colour, drawing.GetPixel(x, top).ToArgb())
+                While drawing.GetPixel(x, top - 1).ToArgb() = colour : top -= 1 : End While
+                While drawing.GetPixel(x, bottom + 1).ToArgb() = colour : bottom += 1 : End While
+                Assert.InRange((top + bottom) \ 2, target.Top, target.Bottom - 1)
+            Next
+        End Using
+        main.Close()
+    End Sub
+End Class

@@ -166,12 +166,12 @@ Public Class Topology
 
 
         'for cycle accurate injection
-        If (injType = 1) Then                               'if packers are to be input into simulator for cycle accuracy
-            ' Injection runs last in the cycle, after the links have delivered their flits.
-            For i = 0 To numNodes - 1
-                TopNodes(i).sendNextFlit()        'Allow nodes to send flits
-            Next
-        End If
+        ' Each node passes the next flit of its packets, or a flit it held back while its input
+        ' buffer was full, into its router. Injection runs last in the cycle, after the links have
+        ' delivered their flits.
+        For i = 0 To numNodes - 1
+            TopNodes(i).sendNextFlit()        'Allow nodes to send flits
+        Next
 
     End Sub
 

@@ -80,7 +80,8 @@ Public Class buffer
 
         If nextpointer > 0 Then
             Dim flitout As Flit = b(0)
-            For i = 0 To My.Settings.buffersize - 1
+            ' size, not the setting: a dynamically grown buffer shifts all of its slots.
+            For i = 0 To size - 1
                 b(i) = b(i + 1)
             Next
             nextpointer = nextpointer - 1

@@ -27,15 +27,16 @@ Public Class BufferTests
         Dim fixedSize = NewBuffer(1)
         Dim growing = NewBuffer(1)
         growing.dynamicBuffering = True
-        For id As Integer = 1 To 5
+        For id As Integer = 1 To 6
             fixedSize.inputFlit(NewFlit(0, 1, id))
             growing.inputFlit(NewFlit(0, 1, id))
         Next
-        Assert.Equal(1, fixedSize.flitsdropped)
+        Assert.Equal(2, fixedSize.flitsdropped)
         Assert.Contains("Packet5 was dropped at node 0.", fixedSize.flowControl_string)
         Assert.Equal("1, 2, 3, 4", fixedSize.ToString())
         Assert.Equal(0, growing.flitsdropped)
-        Assert.Equal("1, 2, 3, 4, 5", growing.ToString())
+        Assert.Equal("1, 2, 3, 4, 5, 6", growing.ToString())
+        Assert.Equal({1, 2, 3, 4, 5, 6}, Enumerable.Range(1, 6).Select(Function(i) CType(growing.outputFlit(), Flit).packetID))
     End Sub
 
     <Fact>

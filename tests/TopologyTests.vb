@@ -44,6 +44,24 @@ Public Class TopologyTests
         main.Close()
     End Sub
 
+    <Fact>
+    Sub AFlitHeldAtItsNodeEntersTheRouterOnceTheInputBufferFrees()
+        Dim main = StartNetwork(1, 4, firstCycle:=False)
+        My.Settings.inputBuffer_options = 2
+        main.ToolStripRun.PerformClick()
+        Dim topology = Topo(main).topology
+        For id As Integer = 1 To 6
+            topology.input_NewFlit(NewFlit(0, 3, id))
+        Next
+        Dim left As Integer = 0
+        For cycle As Integer = 1 To 40
+            main.ToolStripRun.PerformClick()
+            left += topology.numFlits_leftNetwork
+        Next
+        Assert.Equal(6, left)
+        main.Close()
+    End Sub
+
     ''' <summary>
     ''' Option 0 drops a flit at a full input buffer, 1 does not generate it, 2 holds it at the
     ''' node; only the flits that are placed are logged as sent in.

@@ -60,8 +60,9 @@ Public Class FlitInfo
         packetbox_left = Label4.Left
         packetbox_right = Label6.Left + Label6.Width + 30
 
-        ' Integer division of the current settings, not of this flit's packet: 10 \ 4 gives 2.
-        numFlits = My.Settings.packetsize \ My.Settings.flitsize
+        ' From the current settings, not this flit's packet, counted as Node.newPacket counts
+        ' them: 10 / 4 gives 3.
+        numFlits = Math.Ceiling(My.Settings.packetsize / My.Settings.flitsize)
 
         drawing_surface = CreateGraphics()
         'draw top line
@@ -106,6 +107,9 @@ Public Class FlitInfo
             Next
             drawing_surface.DrawString("Packet View", DefaultFont, myBrush, packetbox_right + 5, packetView_top)
         End If
+        drawing_surface.Dispose()
+        pen1.Dispose()
+        myBrush.Dispose()
 
     End Sub
 
@@ -139,6 +143,7 @@ Public Class FlitInfo
         drawingSurface = CreateGraphics()
         ' Clear erases the earlier drawing and Refresh raises Paint to redraw it.
         drawingSurface.Clear(BackColor)
+        drawingSurface.Dispose()
         Refresh()
 
     End Sub

@@ -47,7 +47,9 @@ Public Class FlowControl
             ElseIf (trafficpattern = 1) Then    '[TND] TORNADO TRAFFIC PATTERN
                 destnode = tornado(SourceNode)
             ElseIf (trafficpattern = 2) Then    '[BST] BIT COMPLIMENT TRAFFIC PATTER
-                destnode = bit_complement(SourceNode)
+                Dim bitcomplement_destnode = bit_complement(SourceNode)
+                If bitcomplement_destnode Is Nothing Then Return Nothing    'no destination for this node count
+                destnode = bitcomplement_destnode
             ElseIf (trafficpattern = 3) Then    '[HST] HOTSPOT TRAFFIC PATTERN
                 destnode = hotspot(SourceNode, hotspot_nodeSel)
             Else
@@ -108,8 +110,9 @@ Public Class FlowControl
         Dim i As Integer = source
         Dim k As Integer = NumNodes
 
-        ' Example: 16 nodes, source 3 gives (3 + 8 - 1) Mod 16 = 10.
-        tornado_destnode = ((i + k / 2) - 1) Mod k
+        ' Example: 16 nodes, source 3 gives (3 + 8 - 1) Mod 16 = 10; 9 nodes, source 3 gives
+        ' (3 + 5 - 1) Mod 9 = 7.
+        tornado_destnode = ((i + Math.Ceiling(k / 2)) - 1) Mod k
         Return tornado_destnode
 
     End Function
@@ -160,7 +163,8 @@ Public Class FlowControl
         Dim i As Integer = source
 
         ' About hotspot_trafficPercent out of every 100 packets go to hotspot_node.
-        If this_packetGENPERCENT < hotspot_trafficPercent Then          'FOR EXAMPLE-- MANY PACKETS MONITORED TO GO TO CPU NODE
+        ' The hot spot node itself sends to the other nodes, as a node never sends to itself.
+        If this_packetGENPERCENT < hotspot_trafficPercent And i <> hotspot_node Then          'FOR EXAMPLE-- MANY PACKETS MONITORED TO GO TO CPU NODE
 
             hotspot_destnode = hotspot_node
         Else

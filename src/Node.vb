@@ -34,9 +34,9 @@ Public Class Node
         Dim numFlits, flitType As Integer
         Dim i As Integer
 
-        ' The / operator divides as floating point and CInt rounds half to even, so size 10 with
-        ' flit size 4 gives 2 flits and size 14 gives 4; a result of 0 adds no flits.
-        numFlits = CInt(packet.size / flitsize)  'more flits than seq#
+        ' A part-filled last flit still counts, so size 10 with flit size 4 gives 3 flits and size
+        ' 2 gives 1.
+        numFlits = CInt(Math.Ceiling(packet.size / flitsize))  'more flits than seq#
         For i = 0 To numFlits - 1
             ' A one-flit packet gets type 3; otherwise the first flit is type 0, the last type 2
             ' and any between them type 1.

@@ -52,6 +52,36 @@ Friend Module Sim
         GetType(Control).GetMethod(onEvent, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(control, {args})
     End Sub
 
+    ''' <summary>
+    ''' Runs action, closing each message box it shows, and returns how many it showed.
+    ''' </summary>
+    Function MessageBoxesShownBy(action As Action) As Integer
+        Dim shown As Integer = 0
+        Using answer As New Timer With {.Interval = 50}
+            AddHandler answer.Tick, Sub()
+                                        For Each box In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToArray()
+                                            shown += 1
+                                            box.Close()
+                                        Next
+                                    End Sub
+            answer.Start()
+            action()
+        End Using
+        Return shown
+    End Function
+
+    ''' <summary>
+    ''' Paints the network drawing of a topology window into a bitmap.
+    ''' </summary>
+    Function Drawing(form As TopologyForm) As Bitmap
+        Dim area = form.DrawingArea
+        Dim result As New Bitmap(area.Width, area.Height)
+        Using g = Graphics.FromImage(result)
+            Raise(area, "OnPaint", New PaintEventArgs(g, area.ClientRectangle))
+        End Using
+        Return result
+    End Function
+
     Function NewFlit(source As Integer, destination As Integer, Optional id As Integer = 1) As Flit
         Return New Flit(3, id, 0, source, destination, New SolidBrush(Color.Red), 0)
     End Function

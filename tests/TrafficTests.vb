@@ -24,6 +24,10 @@ Public Class TrafficTests
         Assert.Equal(10, Generator(1, 16, 100).packet_create(3).destination)
         Assert.Equal(10, Generator(2, 16, 100).packet_create(5).destination)
         Assert.Equal(2, Generator(2, 4, 100).packet_create(1).destination)
+        ' Bit complement has no destination with 25 nodes: it says so and nothing is injected.
+        Dim made As Object = 0
+        Assert.Equal(1, MessageBoxesShownBy(Sub() made = Generator(2, 25, 100).packet_create(3)))
+        Assert.Null(made)
     End Sub
 
     <Fact>
@@ -38,6 +42,7 @@ Public Class TrafficTests
             destination = hotspot.packet_create(2).destination
             Assert.NotEqual(2, destination)
             If destination = 7 Then hotspotHits += 1
+            Assert.NotEqual(7, hotspot.packet_create(7).destination)
         Next
         Assert.InRange(hotspotHits, 100, 200)
     End Sub
@@ -57,9 +62,10 @@ Public Class TrafficTests
     Sub APacketBecomesHeadBodyAndTailFlits()
         My.Settings.buffersize = 4
         My.Settings.inputBuffer_options = 0
-        Dim nodes = {New Node(0, 4, 3, 4, 0, 1, 0, 4, 1, False, 32), New Node(1, 4, 3, 4, 0, 1, 0, 4, 1, False, 32)}
+        Dim nodes = {New Node(0, 4, 3, 4, 0, 1, 0, 4, 1, False, 32), New Node(1, 4, 3, 4, 0, 1, 0, 4, 1, False, 32), New Node(2, 4, 3, 4, 0, 1, 0, 4, 1, False, 32)}
         nodes(0).newPacket(New Packet(7, 0, 3, New SolidBrush(Color.Red), 0, 128))
         nodes(1).newPacket(New Packet(8, 1, 3, New SolidBrush(Color.Red), 0, 32))
+        nodes(2).newPacket(New Packet(9, 2, 3, New SolidBrush(Color.Red), 0, 40))
         For Each node In nodes
             node.router.initBuffers()
             For i As Integer = 1 To 4
@@ -72,5 +78,7 @@ Public Class TrafficTests
         Assert.All(flits, Sub(f) Assert.Equal(7, f.packetID))
         Assert.Equal("8", nodes(1).router.buffer(0).ToString())
         Assert.Equal(3, nodes(1).router.buffer(0).b(0).Type)
+        ' A part-filled last flit is still sent.
+        Assert.Equal("9, 9", nodes(2).router.buffer(0).ToString())
     End Sub
 End Class

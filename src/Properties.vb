@@ -28,8 +28,13 @@ Public Class Properties
         ' topology chosen it holds "-1".
         toploogyselindex = TopologySelect.SelectedIndex
         NumNodestxt = NumNodes.Text       'get selected number of nodes from topology selector
-        ' Text converts to Integer implicitly, so the buffer size, hot spot and node count boxes
-        ' must hold whole numbers when OK is pressed.
+        ' Text converts to a number implicitly below, so each box saved as a number must hold one.
+        For Each numberBox As Control In {CCperStep, HotSpotTrafficRate, NumNodes, NodeSize, LinkSize, InjRate, BufferSize, LinkLatency, PacketSize, FlitSize, PhitSize, HotSpot_sel}
+            If Not IsNumeric(numberBox.Text) Then
+                MsgBox("Every box that takes a number must hold one before the settings can be saved.")
+                Exit Sub
+            End If
+        Next
         BufferSizetxt = BufferSize.Text
         If (BufferSizetxt = 0) Then
             MsgBox("The buffer size must be at least 1 in order to ensure proper network functionality.")
@@ -178,6 +183,8 @@ Public Class Properties
         ' + 6.5 ≈ 10, 66 + 6.5 ≈ 73).
         paper.DrawLine(mypen, 10, 10, Me.ClientSize.Width, 10)
         paper.DrawLine(mypen, 10, 73, Me.ClientSize.Width, 73)
+        paper.Dispose()
+        mypen.Dispose()
     End Sub
 
     Private Sub PipelineTypeSel_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PipelineTypeSel.SelectedIndexChanged
@@ -227,7 +234,7 @@ Public Class Properties
     'disallow selection of bit complement traffic pattern when it is meaningless
     'bit complement pattern will not function correctly unless the number of nodes is a power of 2
     Private Sub TrafficPatternSel_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TrafficPatternSel.SelectedIndexChanged
-        If ((TrafficPatternSel.SelectedIndex = 2) And (NumNodes.Text = 9)) Then
+        If ((TrafficPatternSel.SelectedIndex = 2) And (NumNodes.Text = "9")) Then
             MsgBox("Bit Complement Traffic Pattern does not function correctly unless the number of nodes in the topology is a power of 2" + vbNewLine + "Change the number of nodes first before setting bit complement traffic pattern.")
             ' Setting index 0 fires this handler again, but index 0 fails the test, so it stops
             ' there.

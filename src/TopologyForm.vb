@@ -58,6 +58,7 @@ Public Class TopologyForm
     ''' Clears only the form's own surface; the network itself is painted by DrawingArea_Paint.
     ''' </summary>
     Private Sub TopologyForm_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
+        If g IsNot Nothing Then g.Dispose()       'the surface made on the last paint
         g = Me.CreateGraphics()
 
         g.Clear(Color.White)
@@ -137,9 +138,10 @@ Public Class TopologyForm
             ' 16-node torus gives 32 links, one right and one down per node.
             numLinks = CInt(NumNodes * 2)
         ElseIf (topologysel = 3) = True Then                         'for calculating number of links in a FBfly that isn't 4x4 network
-            ' Each node links to every other node in its row and column. Example: 16 nodes give 3
-            ' * 2 * 4 * 2 = 48, that is 6 links in each of 4 rows, doubled for the columns.
-            numLinks = CInt(3 * (Math.Sqrt(NumNodes) - 2) * Math.Sqrt(NumNodes) * 2)
+            ' Each node links to every other node in its row and column, n(n - 1)/2 links in each
+            ' of the n rows and n columns. Example: 16 nodes give 4 * 3 * 4 = 48, that is 6 links
+            ' in each of 4 rows, doubled for the columns; 25 nodes give 100.
+            numLinks = CInt(Math.Sqrt(NumNodes) * (Math.Sqrt(NumNodes) - 1) * Math.Sqrt(NumNodes))
         End If
 
         ' This local array shadows the field of the same name, so the field is not filled here.
@@ -288,7 +290,9 @@ Public Class TopologyForm
 
         ' The ring is drawn straight onto the control surface, not kept in Image, so any repaint
         ' of the box removes it.
-        holder.CreateGraphics.DrawEllipse(New Pen(Brushes.Yellow, 3), holder.ClientRectangle)
+        Using surface As Graphics = holder.CreateGraphics(), ringPen As New Pen(Brushes.Yellow, 3)
+            surface.DrawEllipse(ringPen, holder.ClientRectangle)
+        End Using
     End Sub
     Public Sub NodeStopHighlight_Event(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim holder As PictureBox
@@ -612,7 +616,7 @@ skip:
                     If j = numLinksy - 1 Then
                         ' Start 90 with sweep 180 draws the left half of a 10-pixel-wide ellipse,
                         ' so the wrap link bows left of its column.
-                        e.Graphics.DrawArc(linePen, New Rectangle(xbase - 5 + ((countx Mod width) * (nodeSize + linkSize)), ybase + (nodeSize \ 2), 10, nodemagnitude), 90, 180)
+                        e.Graphics.DrawArc(linePen, New Rectangle(xbase - 5 + ((county Mod width) * (nodeSize + linkSize)), ybase + (nodeSize \ 2), 10, nodemagnitude), 90, 180)
                         debugMsg(23)
                         county = county + 1
                     Else
@@ -711,6 +715,8 @@ skip:
             debugMsg(28)
             error_check = 0
         End If
+        linePen.Dispose()
+        redPen.Dispose()
 
 
         'Mesh calculations:
@@ -722,7 +728,7 @@ skip:
     End Sub
     Private Sub fill_in_node(ByVal nodeID As Integer, ByVal nodeCoord As Point, ByVal e As PaintEventArgs)
         Dim current As Integer
-        Dim offset As Integer
+        Dim offset As Integer = 10      'the first row of flits; each full row moves the next down by 10
         ' This check here makes sure nothing is getting filled in before initialization finishes
         ' Once initialization is completed this routine is called each time the form is painted/repainted
         If debug.mode_DrawingOnly = False And initdone = True Then

@@ -20,6 +20,18 @@ Public Class NetworkTests
         main.Close()
     End Sub
 
+    ''' <summary>
+    ''' Node 4 to node 9 takes link 91, in the last column of a 5 x 5 network's 100 links.
+    ''' </summary>
+    <Fact>
+    Sub TwentyFiveNodeFlattenedButterflyCarriesFlitsOverItsLastLinks()
+        Dim main = StartNetwork(3, 25)
+        Dim flit = NewFlit(4, 9)
+        Topo(main).topology.input_NewFlit(flit)
+        Assert.Equal({9}, RunUntilDelivered(main, flit))
+        main.Close()
+    End Sub
+
     <Fact>
     Sub FourNodeFlattenedButterflyJoinsEveryLinkToALinkBuffer()
         Dim main = StartNetwork(3, 4)
@@ -125,6 +137,47 @@ Public Class NetworkTests
             Next
         Next
         form.ZoomIn.PerformClick()
+        main.Close()
+    End Sub
+
+    ''' <summary>
+    ''' Link 20 wraps around column 0, from node 0 to node 12; its arc bows left of that column.
+    ''' </summary>
+    <Fact>
+    Sub ATorusWrapLinkCarryingAFlitIsDrawnRedBesideItsOwnColumn()
+        Dim main = StartNetwork(2, 16)
+        Dim form = Topo(main)
+        Dim wrap = form.topology.TopLinks(20)
+        form.topology.input_NewFlit(NewFlit(0, 12))
+        For cycle As Integer = 1 To 10
+            If wrap.getNumFlits() = 0 Then main.ToolStripRun.PerformClick()
+        Next
+        Assert.Equal(1, wrap.getNumFlits())
+        Using picture = Drawing(form)
+            Assert.Equal(Color.Red.ToArgb(), picture.GetPixel(wrap.Left, (wrap.Top + wrap.Bottom) \ 2).ToArgb())
+        End Using
+        main.Close()
+    End Sub
+
+    <Fact>
+    Sub EveryFlitInANodeIsDrawnWhereNoOtherCoversIt()
+        Dim main = StartNetwork(1, 16)
+        Dim form = Topo(main)
+        Dim colours = {Color.Red, Color.Lime, Color.Blue, Color.Magenta}
+        For i As Integer = 0 To 3
+            form.topology.TopNodes(0).router.buffer(0).inputFlit(New Flit(3, i + 1, 0, 0, 5, New SolidBrush(colours(i)), 0))
+        Next
+        form.load_num_flitperNode()
+        form.load_flitcolors(0)
+        Using picture = Drawing(form)
+            Dim drawn As New HashSet(Of Integer)
+            For x As Integer = 0 To picture.Width - 1
+                For y As Integer = 0 To picture.Height - 1
+                    drawn.Add(picture.GetPixel(x, y).ToArgb())
+                Next
+            Next
+            Assert.All(colours, Sub(c) Assert.Contains(c.ToArgb(), drawn))
+        End Using
         main.Close()
     End Sub
 End Class

@@ -226,6 +226,8 @@ Public Class SimpleBus
                     busNode(j).pipelinestage(i + 1) = busNode(j).pipelinestage(i)
                     If i = 0 Then
                         badpacket = True
+                    Else
+                        busNode(j).pipelinestage(i) = Nothing   'the flit has moved on to the next stage
                     End If
                 End If
             Next i

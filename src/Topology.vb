@@ -111,6 +111,7 @@ Public Class Topology
                     TopNodes(i).router.buffer(j).Credit = False                                                         'resets credit to false
                 End If
             Next
+            nextnodeID = -1     'the credit's node is not a next hop; only a flit leaving this router sets one
 
             If movingflits_After_PipelineTraversal(i) IsNot Nothing Then                                            'figures out i fthers a flit needs to be forwarded towards another node or destination node
                 nextnodeID = TopNodes(i).router.table.getNextHop(movingflits_After_PipelineTraversal(i).destination)

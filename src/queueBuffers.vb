@@ -40,7 +40,7 @@ Public Class queueBuffers
         ReDim bufferUsageTable(numBuffers - 1, numCols - 1)         'Instantiate the 2d bufferUsageTable
         ReDim bufferStateTable(numBuffers - 1)                      'Instantiate the 1d bufferStateTable
         ReDim buffer(numBuffers - 1, numVCs - 1, sliceSize - 1)     'Instantiate the 3d buffer
-        ReDim feedback(numBuffers - 1, numRows - 1, numVCs - 1, sliceSize - 1)
+        ReDim feedback(numBuffers - 1, numBuffers - 1, numRows - 1, sliceSize - 1)
         ReDim start_vc(numBuffers - 1)
         ReDim start_vc_feedback(numBuffers - 1, numVCs - 1)
 

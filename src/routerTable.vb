@@ -23,11 +23,14 @@ Public Class routerTable
     'Constructor
     Sub New(ByVal numNodes As Integer, ByVal nodeID As Integer, ByVal routeAlgorithmIN As Integer)
         debug = New debug(numNodes)
-        ' ReDim zero-fills these arrays, so every cost and every nextHop starts at 0 until it is
-        ' set.
+        ' ReDim zero-fills these arrays, so every nextHop starts at 0 until it is set. Every cost
+        ' starts at the highest value, so the first route offered for a node is taken.
         ReDim router_id(numNodes - 1)
         ReDim cost(numNodes - 1)
         ReDim nextHop(numNodes - 1)
+        For i = 0 To numNodes - 1
+            cost(i) = Integer.MaxValue
+        Next
         numberNodes = numNodes
         myNodeID = nodeID
         routingAlgorithm = routeAlgorithmIN

@@ -1,5 +1,6 @@
 ''' <summary>
-''' The static X-Y tables of a 16-node network: nextHop(destination) is the link out, 0 at home.
+''' The static X-Y tables of a 16-node network: nextHop(destination) is the link out, 0 at home;
+''' and the rule for filling an entry one route at a time.
 ''' </summary>
 Public Class RoutingTableTests
 
@@ -32,6 +33,15 @@ Public Class RoutingTableTests
         Assert.Equal(17, t.getNextHop(4))
         Assert.Equal(20, t.getNextHop(12))
         Assert.Equal(4, t.getNextHop(15))
+    End Sub
+
+    <Fact>
+    Sub AnEmptyEntryTakesTheFirstRouteOfferedAndThenOnlyACheaperOne()
+        Dim t As New routerTable(16, 5, 0)
+        Assert.True(t.checkTableEntry(9, 3, 12))
+        t.setTableEntry(9, 3, 12)
+        Assert.False(t.checkTableEntry(9, 3, 14))
+        Assert.True(t.checkTableEntry(9, 2, 14))
     End Sub
 
     <Fact>

@@ -539,7 +539,8 @@ Public Class MDIParent1
         Dim dimension As Point = calc_windowSize()
         Dim location As Point
 
-        flowcntrl = New FlowControl()
+        ' A window hidden from the View menu is shown again, with its log, rather than left behind.
+        If flowcntrl Is Nothing OrElse flowcntrl.IsDisposed Then flowcntrl = New FlowControl()
         flowcntrl.MdiParent = Me
 
         flowcntrl.Width = dimension.X
@@ -684,9 +685,8 @@ Public Class MDIParent1
                 location = calc_windowPosition(StatisticsPosition)
             End If
             If ChildForm.Text = "Router Information" Then
-                ' Router windows are matched to RoutingPosition in the order they appear in
-                ' MdiChildren, using a running count as the index.
-                location = calc_windowPosition(RoutingPosition(flitWinCount))
+                ' RoutingPosition is indexed by the node ID of the window's router.
+                location = calc_windowPosition(RoutingPosition(CType(ChildForm, RoutingInfoForm).nodeID))
                 flitWinCount += 1
             End If
             ' A child whose title matches none of the above keeps the location computed for the

@@ -317,6 +317,8 @@ Public Class RoutingInfoForm
         Dim x_start As Integer = 50
         Dim y_start As Integer = 65
         Dim linkArrow As New Pen(Color.Black, 3)
+        Dim boxPen As New Pen(Brushes.Black, 2)         'the stage, buffer and tile outlines
+        Dim creditPen As New Pen(Brushes.Black, 1)
         Dim arrowXcoord(5) As Integer
         Dim buffershift As Integer
 
@@ -337,7 +339,7 @@ Public Class RoutingInfoForm
         For counter = 0 To nodeIN.numPipelineStages - 1
             pipeline_xL = crossbar_switch.Left + 10 + 20 * counter
 
-            e.Graphics.DrawRectangle(New Pen(Brushes.Black, 2), pipeline_xL, pipeLine_yT, 20, 20)
+            e.Graphics.DrawRectangle(boxPen, pipeline_xL, pipeLine_yT, 20, 20)
 
             If nodeIN.checkPipelineSlot(counter + 1) Then
                 e.Graphics.FillRectangle(nodeIN.pipelinestage(counter + 1).color, pipeline_xL, pipeLine_yT, 19, 19)
@@ -356,7 +358,9 @@ Public Class RoutingInfoForm
                 pipelinestageStr = "ST"
             End If
 
-            e.Graphics.DrawString(pipelinestageStr, New Font(FontFamily.GenericSansSerif, pipelinefont), Brushes.Black, pipeline_xL, pipeLine_yT + 3)
+            Using stageFont As New Font(FontFamily.GenericSansSerif, pipelinefont)
+                e.Graphics.DrawString(pipelinestageStr, stageFont, Brushes.Black, pipeline_xL, pipeLine_yT + 3)
+            End Using
         Next
 
         ' From here on, arrows get a head only at their end; the first arrow above was drawn with
@@ -372,7 +376,7 @@ Public Class RoutingInfoForm
             numFlitsinBuf = nodeIN.getNumFlits(link)
             x_start = 50
 
-            e.Graphics.DrawRectangle(New Pen(Brushes.Black, 2), x_start - 20, y_start, 80, inputbox_height)
+            e.Graphics.DrawRectangle(boxPen, x_start - 20, y_start, 80, inputbox_height)
             If numVCs > 1 Then          ' Graph if VCs being used
                 VC_Yposition = y_start + VCspace
 
@@ -384,7 +388,7 @@ Public Class RoutingInfoForm
                     x_start = 50
 
                     For tile = 0 To buffersize - 1
-                        e.Graphics.DrawRectangle(New Pen(Brushes.Black, 2), x_start, VC_Yposition, 10, VCheight)
+                        e.Graphics.DrawRectangle(boxPen, x_start, VC_Yposition, 10, VCheight)
                         If buffershift = 0 Then
                             e.Graphics.FillRectangle(Brushes.Red, x_start, VC_Yposition, 9, VCheight - 1)
                         Else
@@ -400,7 +404,7 @@ Public Class RoutingInfoForm
                 buffershift = buffersize - numFlitsinBuf
 
                 For tile = 0 To buffersize - 1
-                    e.Graphics.DrawRectangle(New Pen(Brushes.Black, 2), x_start, y_start, 10, VCheight)
+                    e.Graphics.DrawRectangle(boxPen, x_start, y_start, 10, VCheight)
                     If buffershift = 0 Then
                         ' The index is reversed, so the fourth of 4 tiles draws b(0). This matches
                         ' the placement in addFlitControls.
@@ -459,11 +463,14 @@ Public Class RoutingInfoForm
 
             credit_register = nodeIN.credit_Registers(link).credit_count
 
-            e.Graphics.DrawRectangle(New Pen(Brushes.Black, 1), crossbar_switch.Location.X + crossbar_switch.Width + 20, y_pos, 10, 15)
+            e.Graphics.DrawRectangle(creditPen, crossbar_switch.Location.X + crossbar_switch.Width + 20, y_pos, 10, 15)
             e.Graphics.DrawString(credit_register, SystemFonts.IconTitleFont, Brushes.Black, crossbar_switch.Location.X + crossbar_switch.Width + 20, y_pos)
 
             y_start = y_start + inputbox_height + space
         Next
+        linkArrow.Dispose()
+        boxPen.Dispose()
+        creditPen.Dispose()
     End Sub
 
     Private Sub RoutingTableButton_Click(sender As Object, e As EventArgs) Handles RoutingTableButton.Click

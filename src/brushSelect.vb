@@ -41,13 +41,13 @@ Public Class brushSelect
     End Sub
 
     ''' <summary>
-    ''' Starting from 0, calls return indices 2, 4, and so on up to 30, then 2 again. Fifteen
-    ''' brushes repeat in turn, and index 0 and the odd indices are never returned.
+    ''' Starting from 0, calls return indices 1, 2, and so on up to 30, then 1 again. Thirty
+    ''' brushes repeat in turn, and index 0 is never returned.
     ''' </summary>
     Public Function nextBrush() As SolidBrush
-        ' Mod gives 0 to 29, and adding 1 keeps the index between 1 and 30, inside the array
-        ' bound.
-        brushCount = (brushCount + 1) Mod NumBrushes + 1
+        ' Mod gives 0 to 29, and adding 1 moves to the next index between 1 and 30, inside the
+        ' array bound.
+        brushCount = brushCount Mod NumBrushes + 1
         Return brushes(brushCount)
     End Function
 

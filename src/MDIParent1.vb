@@ -667,7 +667,6 @@ Public Class MDIParent1
         'refresh all child windows
         Dim location As Point
         Dim dimension As Point = calc_windowSize()
-        Dim flitWinCount As Integer = 0         'counter value to keep track of how many routing info windows have been refreshed
 
         For Each ChildForm As System.Windows.Forms.Form In Me.MdiChildren
             ChildForm.Refresh()             'refresh the child window
@@ -687,7 +686,6 @@ Public Class MDIParent1
             If ChildForm.Text = "Router Information" Then
                 ' RoutingPosition is indexed by the node ID of the window's router.
                 location = calc_windowPosition(RoutingPosition(CType(ChildForm, RoutingInfoForm).nodeID))
-                flitWinCount += 1
             End If
             ' A child whose title matches none of the above keeps the location computed for the
             ' previous child, or (0,0) if it comes first.

@@ -153,7 +153,7 @@ Public Class NetworkTests
             If wrap.getNumFlits() = 0 Then main.ToolStripRun.PerformClick()
         Next
         Assert.Equal(1, wrap.getNumFlits())
-        Using picture = Drawing(form)
+        Using picture = Painted(form.DrawingArea)
             Assert.Equal(Color.Red.ToArgb(), picture.GetPixel(wrap.Left, (wrap.Top + wrap.Bottom) \ 2).ToArgb())
         End Using
         main.Close()
@@ -169,7 +169,7 @@ Public Class NetworkTests
         Next
         form.load_num_flitperNode()
         form.load_flitcolors(0)
-        Using picture = Drawing(form)
+        Using picture = Painted(form.DrawingArea)
             Dim drawn As New HashSet(Of Integer)
             For x As Integer = 0 To picture.Width - 1
                 For y As Integer = 0 To picture.Height - 1

@@ -77,9 +77,7 @@ Public Class RouterInformationTests
         Next
         main.RoutingWindowOpen(router)
         Dim window = CType(Child(main, "Router Information"), RoutingInfoForm)
-        Dim picture = window.PictureBox1
-        Using drawing As New Bitmap(picture.Width, picture.Height), g = Graphics.FromImage(drawing)
-            Raise(picture, "OnPaint", New PaintEventArgs(g, picture.ClientRectangle))
+        Using drawing = Painted(window.PictureBox1)
             Dim targets = window.bufferSlots.Where(Function(t) t IsNot Nothing AndAlso t.flit IsNot Nothing).ToArray()
             Assert.Equal(3, targets.Length)
             ' The middle of the drawn tile, found by following its colour up and down from the

@@ -71,10 +71,9 @@ Friend Module Sim
     End Function
 
     ''' <summary>
-    ''' Paints the network drawing of a topology window into a bitmap.
+    ''' Paints a control, such as a window's drawing area, into a bitmap as the window system would.
     ''' </summary>
-    Function Drawing(form As TopologyForm) As Bitmap
-        Dim area = form.DrawingArea
+    Function Painted(area As Control) As Bitmap
         Dim result As New Bitmap(area.Width, area.Height)
         Using g = Graphics.FromImage(result)
             Raise(area, "OnPaint", New PaintEventArgs(g, area.ClientRectangle))

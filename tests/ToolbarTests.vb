@@ -35,8 +35,7 @@ Public Class ToolbarTests
     Sub ViewRoutingOpensARouterWindowThatDrawsAndClosesIt()
         Dim main = StartNetwork(1, 16)
         main.RoutingToolStripMenuItem.PerformClick()
-        Dim drawing = CType(Child(main, "Router Information"), RoutingInfoForm).PictureBox1
-        Raise(drawing, "OnPaint", New PaintEventArgs(Graphics.FromImage(New Bitmap(drawing.Width, drawing.Height)), drawing.ClientRectangle))
+        Painted(CType(Child(main, "Router Information"), RoutingInfoForm).PictureBox1).Dispose()
         main.RoutingToolStripMenuItem.PerformClick()
         Assert.DoesNotContain(main.MdiChildren, Function(f) f.Text = "Router Information" AndAlso f.Visible)
         main.Close()

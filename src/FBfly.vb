@@ -32,8 +32,6 @@ Public Class FBfly
         ' numNodes is a perfect square.
         Dim column_size As Integer = Math.Sqrt(numNodes)
 
-        Dim squah As Integer = column_size
-
         Dim node1 As Integer
         Dim node2 As Integer
         Dim LegA As Integer
@@ -79,13 +77,13 @@ Public Class FBfly
         For i = 0 To column_size - 1
             ' Joins each node to every node to its right in the same row. For n = 4, row 0 gets
             ' 0-1, 0-2, 0-3, 1-2, 1-3, 2-3, which is 6 links per row.
-            For x = 0 To squah - 2
+            For x = 0 To column_size - 2
                 For z = 0 To n - x - 2
                     'find Node1
-                    node1 = x + i * squah
+                    node1 = x + i * column_size
 
                     'find Node2
-                    node2 = x + 1 + (i * squah) + z
+                    node2 = x + 1 + (i * column_size) + z
 
                     'Add the bidirectional link, implemented as two loops
                     form.topology.TopNodes(node1).router.addLink(localLidIndex, "Right" & z, node2)
@@ -123,14 +121,14 @@ Public Class FBfly
         Dim y As Integer = 0
         ' Same pattern down each column. LegA is row i and LegB is the row x + 1 below it. Link
         ' IDs continue after the last horizontal one.
-        For z = 0 To squah - 1
+        For z = 0 To column_size - 1
             For i = 0 To column_size - 2
                 For x = 0 To n - i - 2
                     'find Node1
-                    LegA = z + i * squah
+                    LegA = z + i * column_size
 
                     'find Node2
-                    LegB = z + (i + 1) * squah + x * column_size
+                    LegB = z + (i + 1) * column_size + x * column_size
 
                     'Add the bidirectional link, implemented as two individual links
                     form.topology.TopNodes(LegB).router.addLink(localLidIndex, "Top" & x, LegA)

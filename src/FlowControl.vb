@@ -119,7 +119,6 @@ Public Class FlowControl
     Private Function bit_complement(ByVal source As Integer)
         Dim multiplier As Integer
         Dim substringbin As String = ""
-        Dim sr As Integer
 
         ' Only 4- and 16-node networks are handled. The ID is padded to 2 or 4 bits so every bit
         ' gets flipped. Example: source 5 of 16 is 0101, giving 1010 = 10.
@@ -135,7 +134,7 @@ Public Class FlowControl
         'FOR EVERY 1 IN THE SOURCE ID, CHANGE IT TO A 0
         'FOR EVERY 0 IN THE SOURCE ID, CHANGE IT TO A 1
         Dim p As Integer = 0
-        Dim function_returnlocal As Integer
+        Dim bitcomplement_destnode As Integer
         Dim substr As String
         ' Walks from the rightmost character so that p matches each bit's weight.
         For i As Integer = (substringbin.Length - 1) To 0 Step -1
@@ -148,13 +147,12 @@ Public Class FlowControl
                 multiplier = 1
             End If
 
-            sr = (multiplier * (2 ^ p))
-            function_returnlocal += sr      'THIS IS THE ID OF THE DESTINATION NODE
+            bitcomplement_destnode += multiplier * (2 ^ p)      'THIS IS THE ID OF THE DESTINATION NODE
 
             p += 1
         Next
 
-        Return function_returnlocal
+        Return bitcomplement_destnode
     End Function
     Private Function hotspot(ByVal source As Integer, ByVal hotspot_node As Integer)
         Dim this_packetGENPERCENT As Integer = (rnd.Next Mod 100)

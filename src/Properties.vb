@@ -18,7 +18,7 @@ Public Class Properties
 
         'check to make sure buffer size is not 0
         'creating the double reciprocal timers causes problems
-        Dim toploogyselindex As String
+        Dim topologyselindex As String
         Dim BufferSizetxt As Integer
         Dim NumNodestxt As String
         Dim HotSpotNodeSel As Integer
@@ -26,7 +26,7 @@ Public Class Properties
 
         ' SelectedIndex becomes a string here and is stored as it is in TopologySel. With no
         ' topology chosen it holds "-1".
-        toploogyselindex = TopologySelect.SelectedIndex
+        topologyselindex = TopologySelect.SelectedIndex
         NumNodestxt = NumNodes.Text       'get selected number of nodes from topology selector
         ' Text converts to a number implicitly below, so each box saved as a number must hold one.
         For Each numberBox As Control In {CCperStep, HotSpotTrafficRate, NumNodes, NodeSize, LinkSize, InjRate, BufferSize, LinkLatency, PacketSize, FlitSize, PhitSize, HotSpot_sel}
@@ -86,7 +86,7 @@ Public Class Properties
         'save all properties to settings
         My.Settings.CCperStep = CCperStep.Text            ' number of clock cycles to display per click of FF
         My.Settings.HotSpotRate = HotSpotTrafficRate.Text     ' hotspot inject rate
-        My.Settings.TopologySel = toploogyselindex        ' save type of topology you wish to simulate
+        My.Settings.TopologySel = topologyselindex        ' save type of topology you wish to simulate
         My.Settings.NumNodes = NumNodestxt       'save number of nodes you want in topology
         My.Settings.numRouterPipeStages = NumPipelineStagesBar.Value     'number of pipeline stages
         My.Settings.NodeSize = NodeSize.Text             ' size of node on display

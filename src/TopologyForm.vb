@@ -185,7 +185,7 @@ Public Class TopologyForm
         Dim base As New Point  'Creating a point to define the base starting point for the topology 
         Dim numlinks As Double
         Dim width As Integer
-        Dim lwpltr As Integer = 0
+        Dim verticalLinkCount As Integer = 0
         Dim nodeSize As Integer
         Dim linkSize As Integer
 
@@ -209,7 +209,7 @@ Public Class TopologyForm
             nodeCoordinates(i) = findNodeCoordinates(i, base)
         Next
 
-        lwpltr = 0 ' count of columns in a row
+        verticalLinkCount = 0 ' count of vertical links
         For i = 0 To (numlinks - 1)
             If i < numlinks \ 2 Then ' creating links as horizontal links
                 ' Horizontal link i sits in column i Mod width and row i \ width. Example:
@@ -219,13 +219,13 @@ Public Class TopologyForm
                 linkCoordinates(i).Y = CInt(base.Y + (nodeSize \ 2) + ((i \ width) * (nodeSize + linkSize)))
                 If i Mod width = width - 1 Then linkCoordinates(i) = New Point(base.X + nodeSize \ 2, base.Y - 5 + (i \ width) * (nodeSize + linkSize))
             Else                 'if greater than 1/2 the way thru the elements, create as vertical links
-                ' lwpltr counts vertical links from 0 down each column; the column is lwpltr \
-                ' width and the row lwpltr Mod width. The last of each column wraps around, over
-                ' the arc drawn left of the column.
-                linkCoordinates(i).X = CInt(base.X + (nodeSize \ 2) + ((lwpltr \ width) * (nodeSize + linkSize)))
-                linkCoordinates(i).Y = CInt(base.Y + nodeSize + ((lwpltr Mod width) * (nodeSize + linkSize)))
-                If lwpltr Mod width = width - 1 Then linkCoordinates(i) = New Point(base.X - 5 + (lwpltr \ width) * (nodeSize + linkSize), base.Y + nodeSize \ 2)
-                lwpltr += 1
+                ' verticalLinkCount counts vertical links from 0 down each column; the column is
+                ' verticalLinkCount \ width and the row verticalLinkCount Mod width. The last of each
+                ' column wraps around, over the arc drawn left of the column.
+                linkCoordinates(i).X = CInt(base.X + (nodeSize \ 2) + ((verticalLinkCount \ width) * (nodeSize + linkSize)))
+                linkCoordinates(i).Y = CInt(base.Y + nodeSize + ((verticalLinkCount Mod width) * (nodeSize + linkSize)))
+                If verticalLinkCount Mod width = width - 1 Then linkCoordinates(i) = New Point(base.X - 5 + (verticalLinkCount \ width) * (nodeSize + linkSize), base.Y + nodeSize \ 2)
+                verticalLinkCount += 1
             End If
         Next
         If topologysel = 1 Then
@@ -336,7 +336,6 @@ Public Class TopologyForm
     Private Function calc_base()
         Dim xbase As Integer
         Dim ybase As Integer
-        Dim lwpltr As Integer = 0
         Dim nodeSize As Integer
         Dim linkSize As Integer
 

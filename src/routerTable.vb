@@ -37,21 +37,21 @@ Public Class routerTable
     End Sub
 
     'Sets 1 entry in the routing table for a specific source node (on the output port where this message came in)
-    Sub setTableEntry(ByVal source As Integer, ByVal acumulatedCost As Integer, ByVal sourceLink As Integer)
+    Sub setTableEntry(ByVal source As Integer, ByVal accumulatedCost As Integer, ByVal sourceLink As Integer)
         ' Overwrites without comparing; checkTableEntry decides whether this call should happen.
         ' source must be in 0..numberNodes-1.
         router_id(source) = source
-        cost(source) = acumulatedCost
+        cost(source) = accumulatedCost
         nextHop(source) = sourceLink
     End Sub
 
     'This function checks if you want to update an entry of the routing table. If the new cost is less
     'than the present, then we want to update the lookup table.
     'If this function returns true, then start with setTableEntry(), else stop.
-    Function checkTableEntry(ByVal source As Integer, ByVal acumulatedCost As Integer, ByVal sourcelink As Integer)
+    Function checkTableEntry(ByVal source As Integer, ByVal accumulatedCost As Integer, ByVal sourcelink As Integer)
         ' Strictly less, so an equal-cost route never replaces the stored one and the first entry
         ' at a given cost is kept.
-        If acumulatedCost < cost(source) Then         'If the new cost is less than the present, then you want to update the lookup table
+        If accumulatedCost < cost(source) Then         'If the new cost is less than the present, then you want to update the lookup table
             Return True
         Else
             Return False

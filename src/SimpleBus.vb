@@ -204,7 +204,7 @@ Public Class SimpleBus
     ''' </summary>
     Private Sub advanceNode_pipelines(ByVal currentcycle As Integer)
         For j = 0 To numNodes - 1
-            Dim badpacket As Boolean = False   'set when this node's first stage moved on
+            Dim firstStageFree As Boolean = False   'set when stage 1 was free and took stage 0's flit
             Dim travelTime As Integer
             For i = (busNode(j).numPipelineStages - 1) To 0 Step -1
                 'Check if last stage has a packet that has reached the destination
@@ -225,7 +225,7 @@ Public Class SimpleBus
                 If busNode(j).pipelinestage(i + 1) Is Nothing Then
                     busNode(j).pipelinestage(i + 1) = busNode(j).pipelinestage(i)
                     If i = 0 Then
-                        badpacket = True
+                        firstStageFree = True
                     Else
                         busNode(j).pipelinestage(i) = Nothing   'the flit has moved on to the next stage
                     End If
@@ -233,13 +233,13 @@ Public Class SimpleBus
             Next i
 
             'If not, see if there is space in buffer.
-            If (busNode(j).getAllBufferNumFlits() > busNode(j).getTotalNumFlitsInPipeline()) And badpacket Then
+            If (busNode(j).getAllBufferNumFlits() > busNode(j).getTotalNumFlitsInPipeline()) And firstStageFree Then
                 'If buffer has space, send the first buffer a flit
                 busNode(j).sendFlit() 'Send a flit into the buffer
             Else
                 ' The shift copies stage 0 forward without clearing it. This clears stage 0 when
                 ' no new flit is sent.
-                If badpacket Then
+                If firstStageFree Then
                     busNode(j).pipelinestage(0) = Nothing
                 End If
             End If  'Otherwise stall the flit in the pipeline

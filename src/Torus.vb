@@ -36,9 +36,9 @@ Public Class Torus
         NodeSize = My.Settings.NodeSize
         LinkSize = My.Settings.LinkSize
 
-        Dim linkNumVar As Integer
-        Dim linkNumHorz As Integer
-        Dim linkNumVert As Integer
+        Dim thisNode As Integer
+        Dim rightNode As Integer
+        Dim lowerNode As Integer
 
         Dim baseX As Integer
         Dim baseY As Integer
@@ -75,25 +75,25 @@ Public Class Torus
 
 
                 ' x is the row and y the column here, so nodes are numbered row by row.
-                linkNumVar = y + (x * col_size)
+                thisNode = y + (x * col_size)
 
                 ' The last column wraps to the first node of the same row, e.g. in a 4 x 4 grid
                 ' node 7 links right to node 4.
                 If (y = col_size - 1) Then
-                    linkNumHorz = y + 1 + (x * col_size) - col_size
+                    rightNode = y + 1 + (x * col_size) - col_size
                 Else
-                    linkNumHorz = y + 1 + (x * col_size)
+                    rightNode = y + 1 + (x * col_size)
                 End If
 
 
-                form.topology.TopNodes(linkNumVar).router.addLink(linkNum, "Right", linkNumHorz) 'link between two nodes is always numbered in the left-to-right order, unless it is the wraparound link
+                form.topology.TopNodes(thisNode).router.addLink(linkNum, "Right", rightNode) 'link between two nodes is always numbered in the left-to-right order, unless it is the wraparound link
 
                 ' Both ends register the same link number, with opposite directions.
-                form.topology.TopNodes(linkNumHorz).router.addLink(linkNum, "Left", linkNumVar)
-                form.topology.TopNodes(linkNumVar).router.Connection1 = linkNum      'Right
-                form.topology.TopNodes(linkNumHorz).router.Connection3 = linkNum     'Left
+                form.topology.TopNodes(rightNode).router.addLink(linkNum, "Left", thisNode)
+                form.topology.TopNodes(thisNode).router.Connection1 = linkNum      'Right
+                form.topology.TopNodes(rightNode).router.Connection3 = linkNum     'Left
 
-                form.topology.TopLinks(linkNum) = New BasicLink(linkNum, linkNumVar, linkNumHorz, linkLatency)
+                form.topology.TopLinks(linkNum) = New BasicLink(linkNum, thisNode, rightNode, linkLatency)
                 With form.topology.TopLinks(linkNum)
                     ' Column y, row x. With NodeSize 40, LinkSize 20, col_size 4 and linkNum 6, this
                     ' gives (baseX + 100, baseY + 80).
@@ -108,7 +108,7 @@ Public Class Torus
                 AddHandler form.topology.TopLinks(linkNum).Click, AddressOf form.LinkClick_Event
                 AddHandler form.topology.TopLinks(linkNum).MouseHover, AddressOf form.LinkHighlight_Event
                 AddHandler form.topology.TopLinks(linkNum).MouseLeave, AddressOf form.LinkStopHighlight_Event
-                debugMsg(4, linkNum, linkNumVar, linkNumHorz)
+                debugMsg(4, linkNum, thisNode, rightNode)
                 linkNum = linkNum + 1
             Next
         Next
@@ -120,22 +120,22 @@ Public Class Torus
         For x As Integer = 0 To col_size - 1 '// y=0, y<=col_size , y++
             For y As Integer = 0 To row_size - 1 '//x=0, x <=row_size, x++
 
-                linkNumVar = x + (y * col_size)
+                thisNode = x + (y * col_size)
 
                 ' The last row wraps to the node in the same column of row 0, e.g. in a 4 x 4 grid
                 ' node 14 links to node 2.
                 If (y = row_size - 1) Then
-                    linkNumVert = x
+                    lowerNode = x
                 Else
-                    linkNumVert = x + ((y + 1) * col_size)
+                    lowerNode = x + ((y + 1) * col_size)
                 End If
 
-                form.topology.TopNodes(linkNumVert).router.addLink(linkNum, "Top", linkNumVar) 'top and bottom are wrong. Link numbered are always from top down
-                form.topology.TopNodes(linkNumVar).router.addLink(linkNum, "Bottom", linkNumVert)
-                form.topology.TopNodes(linkNumVert).router.Connection0 = linkNum     'Top
-                form.topology.TopNodes(linkNumVar).router.Connection2 = linkNum      'Bottom
+                form.topology.TopNodes(lowerNode).router.addLink(linkNum, "Top", thisNode) 'top and bottom are wrong. Link numbered are always from top down
+                form.topology.TopNodes(thisNode).router.addLink(linkNum, "Bottom", lowerNode)
+                form.topology.TopNodes(lowerNode).router.Connection0 = linkNum     'Top
+                form.topology.TopNodes(thisNode).router.Connection2 = linkNum      'Bottom
                 ' End A is the lower node and end B the upper one.
-                form.topology.TopLinks(linkNum) = New BasicLink(linkNum, linkNumVert, linkNumVar, linkLatency)
+                form.topology.TopLinks(linkNum) = New BasicLink(linkNum, lowerNode, thisNode, linkLatency)
                 With form.topology.TopLinks(linkNum)
                     ' m_Link counts vertical links from 0 down each column, while linkNum continues
                     ' after the horizontal ones.
@@ -150,7 +150,7 @@ Public Class Torus
                 AddHandler form.topology.TopLinks(linkNum).Click, AddressOf form.LinkClick_Event
                 AddHandler form.topology.TopLinks(linkNum).MouseHover, AddressOf form.LinkHighlight_Event
                 AddHandler form.topology.TopLinks(linkNum).MouseLeave, AddressOf form.LinkStopHighlight_Event
-                debugMsg(6, linkNum, linkNumVar, linkNumVert)
+                debugMsg(6, linkNum, thisNode, lowerNode)
                 linkNum = linkNum + 1
                 m_Link = m_Link + 1
             Next

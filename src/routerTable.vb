@@ -70,11 +70,9 @@ Public Class routerTable
         debugMsg(0)
 
         ' The grid side is Sqrt(numberNodes), with IDs laid out row by row on a square. With 16
-        ' nodes (side 4), node 6 gets myNodeRow = 2 and myNodeColumn = 1. myNodeRow holds the same
-        ' quantity as networkColumn (ID Mod side), and myNodeColumn the same as networkRow (ID \
-        ' side), which is why they are compared with each other below.
-        Dim myNodeRow As Integer = ((myNodeID) Mod (Sqrt(numberNodes)))     'Keeps track of which row the node is on
-        Dim myNodeColumn As Integer = (myNodeID \ (Sqrt(numberNodes)))      'Keeps track of which column the node is on
+        ' nodes (side 4), node 6 gets myNodeColumn = 2 and myNodeRow = 1.
+        Dim myNodeColumn As Integer = ((myNodeID) Mod (Sqrt(numberNodes)))     'Keeps track of which column the node is on
+        Dim myNodeRow As Integer = (myNodeID \ (Sqrt(numberNodes)))      'Keeps track of which row the node is on
         Dim i As Integer
 
         'Initialize the MESH and TORUS network Rows and Columns arrays (allows you to print out the network layout)
@@ -92,9 +90,9 @@ Public Class routerTable
             ' index and goes top, and a larger ID goes bot. The node's own entry is 0.
             If topologySel = 1 Then
                 For i = 0 To numberNodes - 1          'We want to go through all the nodes and look where it needs to go
-                    If (networkColumn(i) > myNodeRow) Then        'We initially want to travel to the proper column
+                    If (networkColumn(i) > myNodeColumn) Then        'We initially want to travel to the proper column
                         nextHop(i) = right(0)
-                    ElseIf (networkColumn(i) < myNodeRow) Then
+                    ElseIf (networkColumn(i) < myNodeColumn) Then
                         nextHop(i) = left(0)
                     ElseIf (i < myNodeID) Then
                         nextHop(i) = top(0)
@@ -126,7 +124,7 @@ Public Class routerTable
                     ' Counts +1 steps, wrapping at the side length, from the destination column
                     ' back to this node's column; this is the hop count going left. The loop
                     ' always ends because both values lie in 0..side-1.
-                    Do Until current = myNodeRow
+                    Do Until current = myNodeColumn
                         numNodesEast = numNodesEast + 1
                         current = (current + 1) Mod (Sqrt(numberNodes))
                     Loop
@@ -134,7 +132,7 @@ Public Class routerTable
                     current = networkColumn(index)
 
                     'determine how many nodes to go West
-                    Do Until current = myNodeRow
+                    Do Until current = myNodeColumn
                         numNodesWest = numNodesWest + 1
                         If (current = 0) Then                                      'check to see if you are at the 0,0 node
                             current = Sqrt(numberNodes) - 1                                'if you are at 0,0 node, then you wan the highest column value
@@ -151,7 +149,7 @@ Public Class routerTable
                     Else          'You don't have to move in the x direction
                         current = networkRow(index)
                         'determine how many nodes to go South
-                        Do Until current = myNodeColumn
+                        Do Until current = myNodeRow
                             numNodesSouth = numNodesSouth + 1
                             current = (current + 1) Mod (Sqrt(numberNodes))
                         Loop
@@ -159,7 +157,7 @@ Public Class routerTable
                         current = networkRow(index)
 
                         'determine how many nodes to go North
-                        Do Until current = myNodeColumn
+                        Do Until current = myNodeRow
                             numNodesNorth = numNodesNorth + 1
                             If (current = 0) Then                                      'check to see if you are at the 0,0 node
                                 current = Sqrt(numberNodes) - 1                                'if you are at 0,0 node, then you wan the highest column value
@@ -182,37 +180,37 @@ Public Class routerTable
             ElseIf topologySel = 3 Then
                 For i = 0 To numberNodes - 1          'We want to go through all the nodes and look where it needs to go
 
-                    If (networkColumn(i) > myNodeRow) Then        'We initially want to travel to the proper column
-                        If ((networkColumn(i) - myNodeRow) = 3) Then
+                    If (networkColumn(i) > myNodeColumn) Then        'We initially want to travel to the proper column
+                        If ((networkColumn(i) - myNodeColumn) = 3) Then
                             nextHop(i) = right(2)
-                        ElseIf ((networkColumn(i) - myNodeRow) = 2) Then
+                        ElseIf ((networkColumn(i) - myNodeColumn) = 2) Then
                             nextHop(i) = right(1)
                         Else
                             nextHop(i) = right(0)
                         End If
 
-                    ElseIf (networkColumn(i) < myNodeRow) Then
-                        If ((myNodeRow - networkColumn(i)) = 3) Then
+                    ElseIf (networkColumn(i) < myNodeColumn) Then
+                        If ((myNodeColumn - networkColumn(i)) = 3) Then
                             nextHop(i) = left(2)
-                        ElseIf ((myNodeRow - networkColumn(i)) = 2) Then
+                        ElseIf ((myNodeColumn - networkColumn(i)) = 2) Then
                             nextHop(i) = left(1)
                         Else
                             nextHop(i) = left(0)
                         End If
 
                     ElseIf (i > myNodeID) Then
-                        If ((networkRow(i) - myNodeColumn) = 3) Then
+                        If ((networkRow(i) - myNodeRow) = 3) Then
                             nextHop(i) = bot(2)
-                        ElseIf ((networkRow(i) - myNodeColumn) = 2) Then
+                        ElseIf ((networkRow(i) - myNodeRow) = 2) Then
                             nextHop(i) = bot(1)
                         Else
                             nextHop(i) = bot(0)
                         End If
 
                     ElseIf (i < myNodeID) Then 'Go to the proper row now
-                        If ((myNodeColumn - networkRow(i)) = 3) Then
+                        If ((myNodeRow - networkRow(i)) = 3) Then
                             nextHop(i) = top(2)
-                        ElseIf ((myNodeColumn - networkRow(i)) = 2) Then
+                        ElseIf ((myNodeRow - networkRow(i)) = 2) Then
                             nextHop(i) = top(1)
                         Else
                             nextHop(i) = top(0)

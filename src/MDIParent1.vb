@@ -345,7 +345,7 @@ Public Class MDIParent1
         statForm.latencybox = My.Settings.HopsBox
         statForm.throughputbox = My.Settings.Throughputbox
         statForm.bwbox = My.Settings.bwbox
-        statForm.areabox1 = My.Settings.areabox
+        statForm.areabox = My.Settings.areabox
         statForm.powerbox = My.Settings.powerbox
         statForm.droppedbox = My.Settings.droppedFlitbox
 

@@ -6,7 +6,7 @@ Imports System.Windows.Forms
 Public Class RTableForm
     Public nodeIn As Router
     Public numNodes As Integer
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub RTableForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'Form exists to view the routing table for each node at simulation time
         Dim table1 As routerTable = nodeIn.table
         numNodes = table1.numberNodes

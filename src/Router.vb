@@ -471,7 +471,7 @@ Public Class Router
 
     End Function 'run simulation to check the total number of dropped flits in the network
 
-    Private Sub Node_MouseHover(sender As Object, e As EventArgs) Handles Me.MouseHover 'tell node to display tool tip
+    Private Sub Router_MouseHover(sender As Object, e As EventArgs) Handles Me.MouseHover 'tell node to display tool tip
         mtoolTip = Me.ToolTip1
         mtoolTip.Show("HERE", Me)
     End Sub

@@ -36,7 +36,7 @@ Public Class RoutingInfoForm
         child.Show()
     End Sub
 
-    Private Sub Label1_Paint(sender As Object, e As PaintEventArgs) Handles RouteComp_label.Paint
+    Private Sub RouteComp_label_Paint(sender As Object, e As PaintEventArgs) Handles RouteComp_label.Paint
         RouteComp_label.Text = "Route" & vbCr & vbLf & "Computation"
     End Sub
 

@@ -16,7 +16,7 @@ Public Class StatWindow
     Public Property latencybox As Boolean
     Public Property bwbox As Boolean
     Public Property throughputbox As Boolean
-    Public Property areabox1 As Boolean
+    Public Property areabox As Boolean
     Public Property powerbox As Boolean
     Public Property droppedbox As Boolean = True
 
@@ -56,7 +56,7 @@ Public Class StatWindow
                     .Text = "Network Bandwidth: " & bandwidth & " bits per cycle"
                 ElseIf throughputbox And i = 3 Then
                     .Text = "Network Throughput: " & throughput & " bits per cycle"
-                ElseIf areabox1 And i = 4 Then
+                ElseIf areabox And i = 4 Then
                     .Text = "Area of Network: " & area
                 ElseIf powerbox And i = 5 Then
                     .Text = "Power Consumption: " & power
@@ -80,7 +80,7 @@ Public Class StatWindow
         If latencybox Then statLabel(1).Text = "Average Network Latency in Hops: " & AverageLatency
         If bwbox Then statLabel(2).Text = "Network Bandwidth: " & bandwidth & " bits per cycle"
         If throughputbox Then statLabel(3).Text = "Network Throughput: " & throughput & " bits per cycle"
-        If areabox1 Then statLabel(4).Text = "Area of Network: " & area
+        If areabox Then statLabel(4).Text = "Area of Network: " & area
         If powerbox Then statLabel(5).Text = "Power Consumption: " & power
         If droppedbox Then statLabel(6).Text = "Number of Flits Dropped: " & droppedflits
     End Sub

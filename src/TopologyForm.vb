@@ -74,7 +74,7 @@ Public Class TopologyForm
         Next
     End Sub
 
-    Private Sub ZoomOut_Click1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ZoomOut.Click
+    Private Sub ZoomOut_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ZoomOut.Click
 
         'NOTE: added NodeSize property to app.settings
         My.Settings.NodeSize = My.Settings.NodeSize - 5
@@ -91,7 +91,7 @@ Public Class TopologyForm
 
     End Sub
 
-    Private Sub ZoomIn_Click1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ZoomIn.Click
+    Private Sub ZoomIn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ZoomIn.Click
         'NOTE: when scale changes occur, all controls will need to be repainted
 
         My.Settings.NodeSize = My.Settings.NodeSize + 5

@@ -31,8 +31,6 @@ Public Class BasicLink
 
     Public Sub SendFlit(ByVal sendingNode As Integer, ByVal flitIN As Flit)
         'called by router to route flit to next node
-        Dim dest_nextnode(1) As Integer
-
         ' A send into an occupied direction is only reported in a message box, and the new flit is
         ' not stored.
         If sendingNode = A Then     'moving forward to B

@@ -118,7 +118,6 @@ Public Class FBfly
 
         'Step 2
         'Add the links across each column
-        Dim y As Integer = 0
         ' Same pattern down each column. LegA is row i and LegB is the row x + 1 below it. Link
         ' IDs continue after the last horizontal one.
         For z = 0 To column_size - 1
@@ -155,7 +154,6 @@ Public Class FBfly
 
                     'Update tracking variables
                     localLidIndex = localLidIndex + 1
-                    y = y + 1
                 Next
 
             Next

@@ -49,7 +49,7 @@ Public Class FlitInfo
         'brush to define filling the box
         Dim myBrush As New SolidBrush(Color.Black)
         Dim drawing_surface As Graphics
-        Dim packetbox_top, packetbox_bottom, packetbox_left, packetbox_right, leftmargin As Integer
+        Dim packetbox_top, packetbox_bottom, packetbox_right As Integer
         Dim packetView_top, packetView_bottom As Integer
         Dim numFlits, flitwidth, i As Integer
 
@@ -57,7 +57,6 @@ Public Class FlitInfo
         ' drawing.
         packetbox_top = Label4.Top - 3
         packetbox_bottom = Label4.Top + Label4.Height + 3
-        packetbox_left = Label4.Left
         packetbox_right = Label6.Left + Label6.Width + 30
 
         ' From the current settings, not this flit's packet, counted as Node.newPacket counts

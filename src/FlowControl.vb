@@ -27,7 +27,6 @@ Public Class FlowControl
     ''' of range. packetsent records whether this call injected.
     ''' </summary>
     Public Function packet_create(ByVal SourceNode As Integer)
-        Dim MDI_Parent As MDIParent1 = Me.MdiParent
         Dim classObj As Object
         Dim destnode As Integer
         Dim colorIN As Drawing.SolidBrush
@@ -90,11 +89,10 @@ Public Class FlowControl
         'name of the function refers to the traffic pattern 
         'GENERATE A RANDOM DESTINATION NODE IDENTIFICATION NUMBER:
         Dim uniformrandom_destnode As Integer
-        Dim i As Integer = source
         ' NumNodes must be at least 2: with 1 the loop below never ends, and with 0 Mod throws.
         uniformrandom_destnode = rnd.Next Mod NumNodes
 
-        While (uniformrandom_destnode = i) 'SELECT A NEW DESTINATION AS A SOURCE -> SRCE TRANSMISSIONS NOT SUPPORTED
+        While (uniformrandom_destnode = source) 'SELECT A NEW DESTINATION AS A SOURCE -> SRCE TRANSMISSIONS NOT SUPPORTED
             uniformrandom_destnode = rnd.Next Mod NumNodes
         End While
 
@@ -107,12 +105,10 @@ Public Class FlowControl
         'name of the function refers to the traffic patten 
         'GENERATE A RANDOM DESTINATION NODE IDENTIFICATION NUMBER:
         Dim tornado_destnode As Integer
-        Dim i As Integer = source
-        Dim k As Integer = NumNodes
 
         ' Example: 16 nodes, source 3 gives (3 + 8 - 1) Mod 16 = 10; 9 nodes, source 3 gives
         ' (3 + 5 - 1) Mod 9 = 7.
-        tornado_destnode = ((i + Math.Ceiling(k / 2)) - 1) Mod k
+        tornado_destnode = ((source + Math.Ceiling(NumNodes / 2)) - 1) Mod NumNodes
         Return tornado_destnode
 
     End Function
@@ -158,18 +154,17 @@ Public Class FlowControl
         Dim this_packetGENPERCENT As Integer = (rnd.Next Mod 100)
 
         Dim hotspot_destnode As Integer
-        Dim i As Integer = source
 
         ' About hotspot_trafficPercent out of every 100 packets go to hotspot_node.
         ' The hot spot node itself sends to the other nodes, as a node never sends to itself.
-        If this_packetGENPERCENT < hotspot_trafficPercent And i <> hotspot_node Then          'FOR EXAMPLE-- MANY PACKETS MONITORED TO GO TO CPU NODE
+        If this_packetGENPERCENT < hotspot_trafficPercent And source <> hotspot_node Then          'FOR EXAMPLE-- MANY PACKETS MONITORED TO GO TO CPU NODE
 
             hotspot_destnode = hotspot_node
         Else
             hotspot_destnode = (rnd.Next Mod NumNodes)
 
             ' Needs some node that is neither source nor hotspot_node, or this never ends.
-            While hotspot_destnode = i Or hotspot_destnode = hotspot_node
+            While hotspot_destnode = source Or hotspot_destnode = hotspot_node
                 hotspot_destnode = (rnd.Next Mod NumNodes)
             End While
         End If

@@ -145,14 +145,10 @@ Public Class MDIParent1
 
     Private Sub RoutingToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RoutingToolStripMenuItem.Click
         'Open a new router information form for each of the nodes. Set the nodeIN=nodeID of the router.
-        Dim nodeInfoArray(0 To 4) As Integer
         ' tempNode.NodeID is used to index RoutingPosition when the window opens, so it must be
         ' below NumNodes.
         Dim tempNode As New Router(0, 0, 0, 0, 0, 1, 0, 0, 0, False)
         tempNode.initBuffers()      'the router information window draws the router's buffers
-        For i = 0 To 4
-            nodeInfoArray(i) = "0"     'populate array with an invalid flit (flitID = 0)
-        Next
 
         If (RoutingToolStripMenuItem.Checked = False) Then
             RoutingWindowOpen(tempNode)

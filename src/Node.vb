@@ -31,7 +31,7 @@ Public Class Node
 
     Public Sub newPacket(ByVal packet As Packet)
         'break packet down into flits, and place in flit buffer
-        Dim numFlits, flitType As Integer
+        Dim numFlits As Integer
         Dim i As Integer
 
         ' A part-filled last flit still counts, so size 10 with flit size 4 gives 3 flits and size

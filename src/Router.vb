@@ -268,9 +268,6 @@ Public Class Router
         End If
     End Sub
     Public Sub initCreditRegisters()
-        Dim bufferCount As Integer = 0
-
-
         ' One register per link, in link order. It copies downstreamBuffer, so that field must
         ' already be set on each link status.
         ReDim credit_Registers(findNumLinks() - 1)  'find the number of links to establish credit registers for
@@ -360,7 +357,6 @@ Public Class Router
     End Function
     Public Function getAllBufferNumFlits()
         Dim totalNumFlits As Integer = 0
-        Dim bufString As String = ""
         For i = 0 To numBuffers - 1
             totalNumFlits = totalNumFlits + GetnumFlits(i)
         Next
@@ -368,7 +364,6 @@ Public Class Router
     End Function
     Public Function getTotalNumFlitsInPipeline()
         Dim totalFlitsInPipe As Integer = 0
-        Dim bufString As String = ""
         For i = 1 To numPipelineStages  'ignore index 0
             If pipelinestage(i) IsNot Nothing Then
                 totalFlitsInPipe = totalFlitsInPipe + 1
@@ -417,9 +412,7 @@ Public Class Router
 
     End Function
     Public Function findNumLinks()
-        Dim numOfLinks As Integer = 0
-        numOfLinks = linkIndex
-        Return numOfLinks
+        Return linkIndex
     End Function
 
     ''' <summary>

@@ -32,19 +32,16 @@ Public Class StatWindow
 
     Dim statLabel(0 To 7) As Label
     Private Sub StatWindow_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Dim j As Integer = 0
         bandwidth = calcBandwidth()
         ' Rows sit 22 pixels apart starting at 22, so the seven labels run from 22 down to 154.
         For i As Integer = 0 To 6 Step 1
-            j += 1
-
             'creates new label on form for each stat
             statLabel(i) = New Label
             With statLabel(i)
                 'inserts into window
                 .Parent = Me
                 .Left = 20
-                .Top = 22 * j
+                .Top = 22 * (i + 1)
                 .Width = 250
 
                 'inputs the proper parent control before inputing text
@@ -64,7 +61,7 @@ Public Class StatWindow
                     .Text = "Number of Flits Dropped: " & droppedflits
                 End If
 
-                .Name = "StatBox" & j
+                .Name = "StatBox" & (i + 1)
             End With
         Next
     End Sub
@@ -140,12 +137,9 @@ Public Class StatWindow
     Public Sub throughputCalc(ByVal numFlits As Integer, ByVal cycleCount As Integer)
 
         Dim flitsize As Integer = My.Settings.flitsize
-        Dim bw As Integer
 
         numFlits_out += numFlits    'total number of flits out
-        bw = numFlits_out / cycleCount * (flitsize)
-
-        throughput = bw
+        throughput = numFlits_out / cycleCount * (flitsize)
     End Sub
 
 End Class

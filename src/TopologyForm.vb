@@ -222,8 +222,8 @@ Public Class TopologyForm
                 ' verticalLinkCount counts vertical links from 0 down each column; the column is
                 ' verticalLinkCount \ width and the row verticalLinkCount Mod width. The last of each
                 ' column wraps around, over the arc drawn left of the column.
-                linkCoordinates(i).X = CInt(base.X + (nodeSize \ 2) + ((verticalLinkCount \ width) * (nodeSize + linkSize)))
-                linkCoordinates(i).Y = CInt(base.Y + nodeSize + ((verticalLinkCount Mod width) * (nodeSize + linkSize)))
+                linkCoordinates(i).X = base.X + (nodeSize \ 2) + ((verticalLinkCount \ width) * (nodeSize + linkSize))
+                linkCoordinates(i).Y = base.Y + nodeSize + ((verticalLinkCount Mod width) * (nodeSize + linkSize))
                 If verticalLinkCount Mod width = width - 1 Then linkCoordinates(i) = New Point(base.X - 5 + (verticalLinkCount \ width) * (nodeSize + linkSize), base.Y + nodeSize \ 2)
                 verticalLinkCount += 1
             End If
@@ -370,7 +370,6 @@ Public Class TopologyForm
     End Function
     Private Function findNodeCoordinates(ByVal nodeID As Integer, ByVal base As Point) As Point
         Dim width As Integer
-        Dim height As Integer
         Dim nodeCoordinate As Point
 
 
@@ -463,7 +462,6 @@ skip:
         Dim templinkcolor As Color
         Dim nodeCoordinate As Point
 
-        Dim numLinks As Integer
         Dim numLinksy As Integer
         Dim rowCount As Integer
         Dim lastLinkIndex As Integer
@@ -476,7 +474,6 @@ skip:
         Dim linkcolorID As Integer                             ' value used as linkID as to color specific link
 
         pnt_eventarg = e
-        numLinks = CInt(Math.Sqrt(NumNodes) * (Math.Sqrt(NumNodes) - 1)) 'number of links for a FlattedButterfly topology
         width = CInt(Math.Sqrt(NumNodes))                       'calculating the number of nodes in a row (square NoC)
 
         Dim halfNumNodes As Integer = 0
@@ -499,7 +496,7 @@ skip:
             debugMsg(14)
             fill_in_node(i, nodeCoordinate, e)
             debugMsg(15)
-            e.Graphics.DrawString(CStr(i), SystemFonts.MenuFont, Brushes.Black, CInt(nodeCoordinate.X + 5), nodeCoordinate.Y)
+            e.Graphics.DrawString(CStr(i), SystemFonts.MenuFont, Brushes.Black, nodeCoordinate.X + 5, nodeCoordinate.Y)
         Next
         debugMsg(1)
         'draw parallel bus
@@ -587,9 +584,9 @@ skip:
                         ' countx counts straight links only, so the column is countx Mod (width -
                         ' 1) and the row countx \ (width - 1). Example: width 4 and countx 4 give
                         ' column 1, row 1.
-                        pointA.X = CInt(xbase + nodeSize + ((countx Mod (width - 1)) * (nodeSize + linkSize)))
-                        pointA.Y = CInt(ybase + (nodeSize \ 2) + ((countx \ (width - 1)) * (nodeSize + linkSize)))
-                        pointB.X = CInt(xbase + (nodeSize + linkSize) + ((countx Mod (width - 1)) * (nodeSize + linkSize)))
+                        pointA.X = xbase + nodeSize + ((countx Mod (width - 1)) * (nodeSize + linkSize))
+                        pointA.Y = ybase + (nodeSize \ 2) + ((countx \ (width - 1)) * (nodeSize + linkSize))
+                        pointB.X = xbase + (nodeSize + linkSize) + ((countx Mod (width - 1)) * (nodeSize + linkSize))
                         e.Graphics.DrawLine(linePen, pointA.X, pointA.Y, pointB.X, pointA.Y)
                         debugMsg(24)
                         If debug.mode_labelLinks Then                       '   print a label for the link
@@ -621,9 +618,9 @@ skip:
                     Else
                         ' Vertical links are numbered down each column, so here countx \ (width -
                         ' 1) is the column and countx Mod (width - 1) the step within it.
-                        pointA.X = CInt(xbase + (nodeSize \ 2) + ((countx \ (width - 1)) * (nodeSize + linkSize)))
-                        pointA.Y = CInt(ybase + nodeSize + ((countx Mod (width - 1)) * (nodeSize + linkSize)))
-                        pointB.Y = CInt(ybase + (nodeSize + linkSize) + ((countx Mod (width - 1)) * (nodeSize + linkSize)))
+                        pointA.X = xbase + (nodeSize \ 2) + ((countx \ (width - 1)) * (nodeSize + linkSize))
+                        pointA.Y = ybase + nodeSize + ((countx Mod (width - 1)) * (nodeSize + linkSize))
+                        pointB.Y = ybase + (nodeSize + linkSize) + ((countx Mod (width - 1)) * (nodeSize + linkSize))
                         e.Graphics.DrawLine(linePen, pointA.X, pointA.Y, pointA.X, pointB.Y)
                         debugMsg(25)
                         If debug.mode_labelLinks Then                       '   print a label for the link
@@ -726,7 +723,6 @@ skip:
         'torus links connecting each node 2 links for each node 2N, the wrap-around links are drawn as arcs
     End Sub
     Private Sub fill_in_node(ByVal nodeID As Integer, ByVal nodeCoord As Point, ByVal e As PaintEventArgs)
-        Dim current As Integer
         Dim offset As Integer = 10      'the first row of flits; each full row moves the next down by 10
         ' This check here makes sure nothing is getting filled in before initialization finishes
         ' Once initialization is completed this routine is called each time the form is painted/repainted
@@ -751,8 +747,8 @@ skip:
                     End If
                     If Not flit_colors(nodeID)(i) Is Nothing Then
                         ' NodeID given nodecoord is used to place small circle in node for each entry in FIFO n
-                        e.Graphics.DrawEllipse(Pens.Black, CInt(nodeCoord.X + ((10 * (i + 1)) Mod nodeSize)), CInt(nodeCoord.Y + +5 + (offset)), 8, 8)
-                        e.Graphics.FillEllipse(flit_colors(nodeID)(i), CInt(nodeCoord.X + ((10 * (i + 1)) Mod nodeSize)), CInt(nodeCoord.Y + +5 + (offset)), 8, 8)
+                        e.Graphics.DrawEllipse(Pens.Black, nodeCoord.X + ((10 * (i + 1)) Mod nodeSize), nodeCoord.Y + 5 + (offset), 8, 8)
+                        e.Graphics.FillEllipse(flit_colors(nodeID)(i), nodeCoord.X + ((10 * (i + 1)) Mod nodeSize), nodeCoord.Y + 5 + (offset), 8, 8)
                     Else
                         MsgBox("ERROR: [TopologyForm] Function fill_in_node was not able to find the flit color for node" & nodeID)
                     End If

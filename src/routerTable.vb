@@ -282,7 +282,7 @@ Public Class routerTable
             output = output + "    " + CStr(router_id(tableSize)) + "                     " + CStr(cost(tableSize)) + "              " + CStr(nextHop(tableSize)) + vbNewLine
         Next
 
-        Return CStr(output)
+        Return output
     End Function
 
     ''' <summary>

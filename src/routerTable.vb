@@ -276,10 +276,10 @@ Public Class routerTable
 
     Public Overrides Function ToString() As String
         Dim output As String = "Network_id     cost      nextHop" + vbNewLine
-        Dim tableSize As Integer
+        Dim entry As Integer
 
-        For tableSize = 0 To numberNodes - 1
-            output = output + "    " + CStr(router_id(tableSize)) + "                     " + CStr(cost(tableSize)) + "              " + CStr(nextHop(tableSize)) + vbNewLine
+        For entry = 0 To numberNodes - 1
+            output = output + "    " + CStr(router_id(entry)) + "                     " + CStr(cost(entry)) + "              " + CStr(nextHop(entry)) + vbNewLine
         Next
 
         Return output

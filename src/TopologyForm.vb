@@ -209,7 +209,7 @@ Public Class TopologyForm
             nodeCoordinates(i) = findNodeCoordinates(i, base)
         Next
 
-        verticalLinkCount = 0 ' count of vertical links
+        verticalLinkCount = 0
         For i = 0 To (numlinks - 1)
             If i < numlinks \ 2 Then ' creating links as horizontal links
                 ' Horizontal link i sits in column i Mod width and row i \ width. Example:
